@@ -48,3 +48,9 @@ Public Class ImzaYontemiSecimForm
         Close()
     End Sub
 End Class
+
+Public Enum SecilenImzaYontemi
+    SmsElektronik
+    ManuelIslakImza
+    TaslakSonra
+End Enum

@@ -109,7 +109,7 @@ Partial Public Class WordServisi
                     ' This fallback always gives a six-digit number from 100000 to 999999 and
                     ' gives the same value for the same id on every run. For id 1: 7919 + 482910 =
                     ' 490829, Mod 900000 = 490829, plus 100000 = 590829.
-                    yetkiliOnayKod = (Math.Abs((sozlesmeId * 7919 + 482910) Mod 900000) + 100000).ToString()
+                    yetkiliOnayKod = (System.Math.Abs((sozlesmeId * 7919 + 482910) Mod 900000) + 100000).ToString()
                 End If
                 ' The code is written back even when it came from the SMS log, so later runs find
                 ' a valid stored code and skip this whole block.
