@@ -225,7 +225,7 @@ Partial Class IadeAlForm
         Me.cbIadeYakit.Location = New System.Drawing.Point(135, 92)
         Me.cbIadeYakit.Size = New System.Drawing.Size(220, 26)
         Me.cbIadeYakit.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
-        Me.cbIadeYakit.Items.AddRange(New Object() {"Full / Dolu Depo", "7/8", "3/4", "1/2", "3/8", "1/4", "1/8", "Rezerv / Bos Depo"})
+        Me.cbIadeYakit.Items.AddRange(New Object() {"Full / Dolu Depo", "7/8 Depo", "3/4 Depo", "1/2 Depo (Yarım)", "3/8 Depo", "1/4 Depo (Çeyrek)", "1/8 Depo", "Rezerv / Boş Depo"})
         '
         'lblNotlar
         '

@@ -189,7 +189,7 @@ Public Class IadeAlForm
         Dim iadeYakit As String = If(cbIadeYakit.SelectedItem IsNot Nothing, cbIadeYakit.SelectedItem.ToString(), "")
 
         ' Yakit seviyesi karsilastirmasi
-        Dim yakitSeviyeleri() As String = {"Full / Dolu Depo", "7/8", "3/4", "1/2", "3/8", "1/4", "1/8", "Rezerv / Bos Depo"}
+        Dim yakitSeviyeleri() As String = {"Full / Dolu Depo", "7/8 Depo", "3/4 Depo", "1/2 Depo (Yarım)", "3/8 Depo", "1/4 Depo (Çeyrek)", "1/8 Depo", "Rezerv / Boş Depo"}
         ' This list must stay in the same order as the cbIadeYakit items. A higher index means
         ' less fuel.
         Dim teslimIndex As Integer = Array.IndexOf(yakitSeviyeleri, _teslimYakit)

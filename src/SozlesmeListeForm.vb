@@ -87,6 +87,7 @@ Public Class SozlesmeListeForm
         AddHandler btnKabisParent.Click, Sub(s, ev)
             Dim kabisMenu As New ContextMenuStrip()
             kabisMenu.Font = New Font("Segoe UI", 9.5!)
+            kabisMenu.Items.Add("📡 KABİS'e Otomatik Gönder", Nothing, AddressOf btnKabisBildir_Click)
             kabisMenu.Items.Add("🌐 KABİS Portalı (EGM)", Nothing, AddressOf btnKabisPortal_Click)
             kabisMenu.Items.Add("📋 KABİS Bilgilerini Panoya Kopyala", Nothing, AddressOf btnKabisKopyala_Click)
             kabisMenu.Items.Add("✓ Bildirildi Olarak İşaretle", Nothing, AddressOf btnKabisManuel_Click)
@@ -1101,9 +1102,9 @@ Public Class SozlesmeListeForm
             If btnTabAktif.Checked Then
                 filtreler.Add("Durum = 'Aktif'")
             ElseIf btnTabBeklemede.Checked Then
-                filtreler.Add("Durum = 'Beklemede' OR Durum = 'Onaylı'")
+                filtreler.Add("(Durum = 'Bekliyor' OR Durum = 'Onaylı')")
             ElseIf btnTabBiten.Checked Then
-                filtreler.Add("Durum = 'Biten' OR Durum = 'Tamamlandı'")
+                filtreler.Add("(Durum = 'İade Edildi' OR Durum = 'Tamamlandı')")
             ElseIf btnTabIptal.Checked Then
                 filtreler.Add("Durum = 'İptal'")
             End If

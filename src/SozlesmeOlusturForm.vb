@@ -11,7 +11,7 @@ Public Class SozlesmeOlusturForm
         dtBaslangic.Value = DateTime.Today
         dtVizeTarihi.Value = DateTime.Today.AddYears(1)
         numSure.Value = 12
-        cbKiraTipi.SelectedItem = "Aylik"
+        cbKiraTipi.SelectedItem = "Aylık"
 
         MusterileriYukle()
         AraclariYukle()

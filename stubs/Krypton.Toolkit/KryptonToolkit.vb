@@ -259,27 +259,37 @@ Namespace Krypton.Toolkit
         End Sub
     End Class
 
+    ''' <summary>A button that stays pressed: a click toggles Checked, and a checked button is drawn framed.</summary>
     Public Class KryptonCheckButton
-        Inherits CheckBox
+        Inherits KryptonButton
 
-        Public ReadOnly Property Values As KryptonValues
-        Public ReadOnly Property StateCommon As New PaletteState()
+        Private _checked As Boolean
+        Public Event CheckedChanged As EventHandler
 
-        Public Sub New()
-            Appearance = Appearance.Button
-            TextAlign = ContentAlignment.MiddleCenter
-            FlatStyle = FlatStyle.Flat
-            Values = New KryptonValues(Me)
-            StateCommon.Back = New PaletteValues(Sub(p) If p.Color1 <> Color.Empty Then BackColor = p.Color1)
-            StateCommon.Border = New PaletteValues(Sub(p) If p.Color1 <> Color.Empty Then FlatAppearance.BorderColor = p.Color1)
-            StateCommon.Content = New PaletteContent(Sub(p)
-                                                     End Sub,
-                                                     Sub(p)
-                                                         If p.Color1 <> Color.Empty Then ForeColor = p.Color1
-                                                         If p.Font IsNot Nothing Then Font = p.Font
-                                                     End Sub,
-                                                     Sub(p)
-                                                     End Sub)
+        Public Property Checked As Boolean
+            Get
+                Return _checked
+            End Get
+            Set(value As Boolean)
+                If _checked = value Then Return
+                _checked = value
+                Invalidate()
+                RaiseEvent CheckedChanged(Me, EventArgs.Empty)
+            End Set
+        End Property
+
+        Protected Overrides Sub OnClick(e As EventArgs)
+            Checked = Not Checked
+            MyBase.OnClick(e)
+        End Sub
+
+        Protected Overrides Sub OnPaint(e As PaintEventArgs)
+            MyBase.OnPaint(e)
+            If Checked Then
+                Using kalem As New Pen(SystemColors.Highlight, 3)
+                    e.Graphics.DrawRectangle(kalem, 1, 1, Width - 3, Height - 3)
+                End Using
+            End If
         End Sub
     End Class
 
@@ -305,6 +315,7 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property StateCommon As New PaletteState()
 
         Public Sub New()
+            StateCommon.Back = New PaletteValues(Sub(p) If p.Color1 <> Color.Empty Then BackColor = p.Color1)
             StateCommon.Content = New PaletteContent(Sub(p)
                                                          If p.Color1 <> Color.Empty Then ForeColor = p.Color1
                                                          If p.Font IsNot Nothing Then Font = p.Font
@@ -320,6 +331,7 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property StateCommon As New PaletteState()
 
         Public Sub New()
+            StateCommon.Back = New PaletteValues(Sub(p) If p.Color1 <> Color.Empty Then BackColor = p.Color1)
             StateCommon.Content = New PaletteContent(Sub(p) If p.Font IsNot Nothing Then Font = p.Font, Sub(p)
                                                                                                        End Sub, Sub(p)
                                                                                                                 End Sub)

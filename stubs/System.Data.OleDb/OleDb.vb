@@ -37,7 +37,7 @@ Namespace Global.System.Data.OleDb
         End Property
 
         Public Sub Open()
-            Dim kaynak = Regex.Match(ConnectionString, "Data Source=([^;]*)", RegexOptions.IgnoreCase).Groups(1).Value.Trim()
+            Dim kaynak = Regex.Match(ConnectionString, "Data Source=([^;]*)", RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant).Groups(1).Value.Trim()
             Sqlite = New SqliteConnection("Data Source=" & kaynak & ";Version=3")
             Sqlite.Open()
             ' The background e-mail thread and the screens may use the file at once: wait for a
@@ -272,13 +272,13 @@ Namespace Global.System.Data.OleDb
                                                                  metinler.Add(m.Value)
                                                                  Return ChrW(1) & (metinler.Count - 1).ToString() & ChrW(1)
                                                              End Function)
-            govde = Regex.Replace(govde, "\bAUTOINCREMENT\s+PRIMARY\s+KEY", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase)
+            govde = Regex.Replace(govde, "\bAUTOINCREMENT\s+PRIMARY\s+KEY", "INTEGER PRIMARY KEY AUTOINCREMENT", RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant)
             ' SQLite can't add a constraint to a table; a trigger refuses deleting a referenced row instead.
             govde = Regex.Replace(govde, "^\s*ALTER\s+TABLE\s+(\w+)\s+ADD\s+CONSTRAINT\s+(\w+)\s+FOREIGN\s+KEY\s*\((\w+)\)\s*REFERENCES\s+(\w+)\s*\((\w+)\)\s*$",
-                                  "CREATE TRIGGER $2 BEFORE DELETE ON $4 WHEN EXISTS (SELECT 1 FROM $1 WHERE $3 = OLD.$5) BEGIN SELECT RAISE(ABORT, 'FOREIGN KEY constraint failed'); END", RegexOptions.IgnoreCase)
-            govde = Regex.Replace(govde, "@@IDENTITY", "last_insert_rowid()", RegexOptions.IgnoreCase)
-            govde = Regex.Replace(govde, "\bNow\(\)", "datetime('now','localtime')", RegexOptions.IgnoreCase)
-            govde = Regex.Replace(govde, "\bIsNull\(([^()]*)\)", "($1 IS NULL)", RegexOptions.IgnoreCase)
+                                  "CREATE TRIGGER $2 BEFORE DELETE ON $4 WHEN EXISTS (SELECT 1 FROM $1 WHERE $3 = OLD.$5) BEGIN SELECT RAISE(ABORT, 'FOREIGN KEY constraint failed'); END", RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant)
+            govde = Regex.Replace(govde, "@@IDENTITY", "last_insert_rowid()", RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant)
+            govde = Regex.Replace(govde, "\bNow\(\)", "datetime('now','localtime')", RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant)
+            govde = Regex.Replace(govde, "\bIsNull\(([^()]*)\)", "($1 IS NULL)", RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant)
             govde = Regex.Replace(govde, "\bFormat\(([^,()]+),\s*\x01(\d+)\x01\s*\)", Function(m)
                                                                                        Dim bicim = metinler(CInt(m.Groups(2).Value))
                                                                                        For Each eslesme In {"yyyy|%Y", "MM|%m", "dd|%d", "HH|%H", "mm|%M", "ss|%S"}
@@ -286,7 +286,7 @@ Namespace Global.System.Data.OleDb
                                                                                            bicim = bicim.Replace(p(0), p(1))
                                                                                        Next
                                                                                        Return $"strftime({bicim}, {m.Groups(1).Value})"
-                                                                                   End Function, RegexOptions.IgnoreCase)
+                                                                                   End Function, RegexOptions.IgnoreCase Or RegexOptions.CultureInvariant)
             govde = govde.Replace("&", "||")
             Return Regex.Replace(govde, "\x01(\d+)\x01", Function(m) metinler(CInt(m.Groups(1).Value)))
         End Function

@@ -7,10 +7,10 @@ Public Module TestOrtami
     Private _sayac As Integer
 
     ''' <summary>
-    ''' Runs the action and answers every message box it shows with OK; returns their texts. Any
-    ''' other dialog it opens is handed once to <paramref name="diyalog"/>.
+    ''' Runs the action and answers every message box it shows with <paramref name="yanit"/>; returns
+    ''' their texts. Any other dialog it opens is handed once to <paramref name="diyalog"/>.
     ''' </summary>
-    Public Function MesajlariYakala(islem As Action, Optional diyalog As Action(Of Form) = Nothing) As List(Of String)
+    Public Function MesajlariYakala(islem As Action, Optional diyalog As Action(Of Form) = Nothing, Optional yanit As DialogResult = DialogResult.OK) As List(Of String)
         Dim mesajlar As New List(Of String)
         Dim gorulen As New HashSet(Of Form)
         Using zamanlayici As New Timer With {.Interval = 50}
@@ -19,7 +19,7 @@ Public Module TestOrtami
                                                  If f.GetType().Name = "MessageBoxForm" Then
                                                      Dim metin = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                                      mesajlar.Add(f.Text & vbLf & CStr(metin?.GetValue(f)))
-                                                     f.DialogResult = DialogResult.OK
+                                                     f.DialogResult = yanit
                                                      f.Close()
                                                  ElseIf f.Modal AndAlso diyalog IsNot Nothing AndAlso gorulen.Add(f) Then
                                                      diyalog(f)
