@@ -92,4 +92,36 @@ Public Class FormTestleri
             Assert.Empty(gorunen())
         End Using
     End Sub
+
+    <Fact>
+    Public Sub AnaMenuHerEkraniAcarHakkindaSurumuVeTalepFormunuGosterir()
+        OrnekSozlesme()
+        Using ana As New AnaForm()
+            ana.Show()
+            For Each menu In {(ana.btnAraclar, GetType(AracForm)), (ana.btnMusteriler, GetType(MusteriForm)), (ana.btnSozlesmeler, GetType(SozlesmeListeForm)),
+                              (ana.btnSozlesmeOlustur, GetType(SozlesmeOlusturForm)), (ana.btnAyarlar, GetType(AyarlarForm)), (ana.btnAnasayfa, GetType(OzetPaneliForm))}
+                menu.Item1.PerformClick()
+                Assert.IsType(menu.Item2, ana.pnlContent.Controls.OfType(Of Form)().Single())
+                Assert.Equal(Color.LightGreen, menu.Item1.ForeColor)
+            Next
+            Dim ozet = ana.pnlContent.Controls.OfType(Of OzetPaneliForm)().Single()
+            Assert.Equal(VeritabaniModulu.AracSayisiGetir(False).ToString(), ozet.lblBosArac.Text)
+
+            Dim acilanlar As New List(Of Form)
+            MesajlariYakala(Sub() ana.btnHakkinda.PerformClick(), Sub(d)
+                                                                     acilanlar.Add(d)
+                                                                     Dim hakkinda = TryCast(d, HakkindaForm)
+                                                                     If hakkinda Is Nothing Then
+                                                                         d.Close()
+                                                                     Else
+                                                                         Assert.Contains("v1.0.4", hakkinda.lblSurum.Text)
+                                                                         hakkinda.BeginInvoke(Sub()
+                                                                                                  hakkinda.btnTalepGonder.PerformClick()
+                                                                                                  hakkinda.Close()
+                                                                                              End Sub)
+                                                                     End If
+                                                                 End Sub)
+            Assert.Equal({GetType(HakkindaForm), GetType(TalepForm)}, acilanlar.Select(Function(f) f.GetType()))
+        End Using
+    End Sub
 End Class
