@@ -83,7 +83,7 @@ Public Class GuncellemeForm
             Using wcNotes As New WebClient()
                 wcNotes.Encoding = System.Text.Encoding.UTF8
                 wcNotes.CachePolicy = New System.Net.Cache.HttpRequestCachePolicy(System.Net.Cache.HttpRequestCacheLevel.NoCacheNoStore)
-                Dim notUrl As String = "http://guncelleme.example/uygulamalar/Kiralama/surum_notlari.txt?t=" & DateTime.Now.Ticks.ToString()
+                Dim notUrl As String = ConfigurationManager.AppSettings("SurumNotlariUrl") & "?t=" & DateTime.Now.Ticks.ToString()
                 notText = Await wcNotes.DownloadStringTaskAsync(notUrl)
                 txtSurumNotlari.Text = notText
             End Using

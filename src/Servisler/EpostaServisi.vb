@@ -5,8 +5,8 @@ Imports System.Text
 Namespace Servisler
 Public Class EpostaServisi
     ' SMTP Ayarları
-    Private Const SMTP_HOST As String = "mail.ornekyazilim.example"
-    Private Const SMTP_PORT As Integer = 587
+    Private Shared ReadOnly SMTP_HOST As String = ConfigurationManager.AppSettings("SmtpHost")
+    Private Shared ReadOnly SMTP_PORT As Integer = CInt(ConfigurationManager.AppSettings("SmtpPort"))
     Private Const SMTP_USER As String = "webmaster1@ornekyazilim.example"
     Private Const SMTP_PASS As String = "SMTP_PASSWORD"
     Private Const HEDEF_EMAIL As String = "destek@ornekyazilim.example"

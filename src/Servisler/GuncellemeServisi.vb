@@ -4,8 +4,8 @@ Imports System.IO
 Namespace Servisler
 Public Class GuncellemeServisi
     ' Sunucu üzerindeki versiyon kontrol metni
-    Public Const SURUM_URL As String = "http://ornekyazilim.example/uygulamalar/Kiralama/version.txt"
-    Public Const SETUP_URL As String = "http://ornekyazilim.example/uygulamalar/Kiralama/setup.exe"
+    Public Shared ReadOnly SURUM_URL As String = ConfigurationManager.AppSettings("SurumUrl")
+    Public Shared ReadOnly SETUP_URL As String = ConfigurationManager.AppSettings("SetupUrl")
 
     Public Shared Function MevcutVersiyon() As String
         Dim v = Reflection.Assembly.GetExecutingAssembly().GetName().Version

@@ -48,7 +48,7 @@ Public Class NetgsmServisi
             content.Add(New StringContent(mesaj), "message")
             content.Add(New StringContent(header), "msgheader")
 
-            Dim resp As HttpResponseMessage = Await client.PostAsync("https://api.netgsm.com.tr/sms/send/get", content)
+            Dim resp As HttpResponseMessage = Await client.PostAsync(ConfigurationManager.AppSettings("NetgsmAdres") & "/sms/send/get", content)
 
             ' Only a body starting with "00" counts as sent. Any other reply, including an HTTP
             ' error page, gives False.
@@ -97,7 +97,7 @@ Public Class NetgsmServisi
             ' together.
             Dim content As New StringContent(req, Encoding.GetEncoding("iso-8859-9"), "application/xml")
 
-            Dim res As HttpResponseMessage = Await client.PostAsync("https://api.netgsm.com.tr/balance/list/xml", content)
+            Dim res As HttpResponseMessage = Await client.PostAsync(ConfigurationManager.AppSettings("NetgsmAdres") & "/balance/list/xml", content)
             Dim data As String = Await res.Content.ReadAsStringAsync()
 
 

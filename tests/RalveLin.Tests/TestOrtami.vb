@@ -23,3 +23,59 @@ Public Module TestOrtami
         Return mesajlar
     End Function
 End Module
+
+''' <summary>
+''' Dış servislerin yerine geçen DisServisler programını (stubs/DisServisler) test klasöründen
+''' başlatır ve koleksiyonun testleri bitince durdurur. Kayıtları Veri klasörüne yazar.
+''' </summary>
+Public Class DisServislerProgrami
+    Implements IDisposable
+    Public Shared ReadOnly Veri As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Veri")
+    Private ReadOnly _surec As Process
+
+    Public Sub New()
+        If IO.Directory.Exists(Veri) Then IO.Directory.Delete(Veri, True)
+        _surec = Process.Start(New ProcessStartInfo("mono", "DisServisler.exe") With {.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory, .UseShellExecute = False})
+        For i = 1 To 100
+            Try
+                Using New Net.Sockets.TcpClient("127.0.0.1", 5080)
+                End Using
+                Using New Net.Sockets.TcpClient("127.0.0.1", 2525)
+                End Using
+                Return
+            Catch
+                Threading.Thread.Sleep(100)
+            End Try
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _surec.Kill()
+        _surec.WaitForExit()
+    End Sub
+End Class
+
+<CollectionDefinition("DisServisler")>
+Public Class DisServislerKoleksiyonu
+    Implements ICollectionFixture(Of DisServislerProgrami)
+End Class
+
+Public Module DisServisKayitlari
+    ''' <summary>Koşul sağlanana dek, en çok 20 saniye, pencere mesajlarını işler.</summary>
+    Public Sub Bekle(kosul As Func(Of Boolean))
+        Dim sure = Stopwatch.StartNew()
+        Do Until kosul() OrElse sure.Elapsed.TotalSeconds > 20
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>DisServisler'in Giden klasöründeki e-postalar, eskiden yeniye; base64 bölümleri çözülmüş.</summary>
+    Public Function GidenEpostalar() As List(Of String)
+        Dim klasor = IO.Path.Combine(DisServislerProgrami.Veri, "Giden")
+        If Not IO.Directory.Exists(klasor) Then Return New List(Of String)
+        Return IO.Directory.GetFiles(klasor, "*.eml").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).ThenBy(Function(f) f).
+            Select(Function(f) Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(f), "(?m)^Content-Transfer-Encoding: base64\r\n(?:.+\r\n)*\r\n((?:[A-Za-z0-9+/=]+\r\n)+)",
+                                                                     Function(m) m.Value.Replace(m.Groups(1).Value, Text.Encoding.UTF8.GetString(Convert.FromBase64String(m.Groups(1).Value))))).ToList()
+    End Function
+End Module
