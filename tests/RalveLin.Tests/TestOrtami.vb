@@ -103,12 +103,29 @@ Public Module DisServisKayitlari
         Loop
     End Sub
 
+    ''' <summary>
+    ''' Ayarlar satırına firma telefonunu ve DisServisler'deki Netgsm ve KABİS hesaplarını yazar;
+    ''' değiştirilmek istenen alan parametreyle verilir.
+    ''' </summary>
+    Public Sub HesaplariKaydet(Optional netgsmSifre As String = "DEMO_SIFRE", Optional kabisKullanici As String = "kabis@ornekfirma.example",
+                               Optional kabisSifre As String = "KABIS_DEMO", Optional kabisAdres As String = "http://127.0.0.1:5080/kabis")
+        VeritabaniModulu.AyarlariKaydet("RalveLin", "0500 111 22 33", "info@ralvelin.example", "8501234567", netgsmSifre, "LANRINOR",
+                                        kabisAktif:=True, kabisKullanici:=kabisKullanici, kabisSifre:=kabisSifre, kabisSirketKodu:="34001", kabisWsUrl:=kabisAdres)
+    End Sub
+
+    ''' <summary>DisServisler'in sms.log dosyasındaki SMS kayıtları, eskiden yeniye.</summary>
+    Public Function SmsKayitlari() As List(Of String)
+        Dim dosya = IO.Path.Combine(DisServislerProgrami.Veri, "sms.log")
+        If Not IO.File.Exists(dosya) Then Return New List(Of String)
+        Return IO.File.ReadAllText(dosya).Split({New String("-"c, 60)}, StringSplitOptions.None).Select(Function(k) k.Trim()).Where(Function(k) k <> "").ToList()
+    End Function
+
     ''' <summary>DisServisler'in Giden klasöründeki e-postalar, eskiden yeniye; base64 bölümleri çözülmüş.</summary>
     Public Function GidenEpostalar() As List(Of String)
         Dim klasor = IO.Path.Combine(DisServislerProgrami.Veri, "Giden")
         If Not IO.Directory.Exists(klasor) Then Return New List(Of String)
         Return IO.Directory.GetFiles(klasor, "*.eml").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).ThenBy(Function(f) f).
-            Select(Function(f) Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(f), "(?m)^Content-Transfer-Encoding: base64\r\n(?:.+\r\n)*\r\n((?:[A-Za-z0-9+/=]+\r\n)+)",
+            Select(Function(f) Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(f), "(?im)^Content-Transfer-Encoding: base64\r\n(?:.+\r\n)*\r\n((?:[A-Za-z0-9+/=]+\r\n)+)",
                                                                      Function(m) m.Value.Replace(m.Groups(1).Value, Text.Encoding.UTF8.GetString(Convert.FromBase64String(m.Groups(1).Value))))).ToList()
     End Function
 End Module

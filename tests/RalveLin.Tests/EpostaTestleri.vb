@@ -1,5 +1,5 @@
 <Collection("DisServisler")>
-Public Class TalepTestleri
+Public Class EpostaTestleri
     <Fact>
     Public Sub TalepFormuEksikAlanlariReddederTamTalebiEpostaIleIletir()
         Dim oncekiEpostalar = GidenEpostalar().Count
@@ -33,5 +33,17 @@ Public Class TalepTestleri
         For Each alan In {"Ayşe Yılmaz", "Örnek Lojistik", "0532 111 22 33", "ayse@ornek.example", "Sözleşme şablonuna yeni bir alan eklenmesini istiyoruz."}
             Assert.Contains(alan, eposta)
         Next
+    End Sub
+
+    <Fact>
+    Public Sub SozlesmeBelgeleriVerilenAdreseEkleriyleGider()
+        Dim id = OrnekSozlesme()
+        Assert.True(RalveLin.Servisler.EpostaServisi.SozlesmeEpostaGonder(id, "muhasebe@ornek.example"))
+        Dim eposta = GidenEpostalar().Last()
+        Assert.Contains("To: muhasebe@ornek.example", eposta)
+        Assert.Contains(CStr(SozlesmeSatiri(id)("Plaka")), eposta)
+        ' Kira sözleşmesi, çerçeve sözleşmesi ve teslim tutanağı PDF olarak eklidir.
+        Assert.Equal(3, Text.RegularExpressions.Regex.Matches(eposta, "(?i)content-disposition: attachment").Count)
+        Assert.Equal(3, Text.RegularExpressions.Regex.Matches(eposta, "(?i)content-type: application/pdf(?:.+\r\n)*\r\n%PDF-").Count)
     End Sub
 End Class
