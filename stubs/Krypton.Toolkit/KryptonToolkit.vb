@@ -305,6 +305,7 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property StateCommon As New PaletteState()
 
         Public Sub New()
+            StateCommon.Back = New PaletteValues(Sub(p) If p.Color1 <> Color.Empty Then BackColor = p.Color1)
             StateCommon.Content = New PaletteContent(Sub(p)
                                                          If p.Color1 <> Color.Empty Then ForeColor = p.Color1
                                                          If p.Font IsNot Nothing Then Font = p.Font
