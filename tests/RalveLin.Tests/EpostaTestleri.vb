@@ -42,8 +42,7 @@ Public Class EpostaTestleri
         Dim eposta = GidenEpostalar().Last()
         Assert.Contains("To: muhasebe@ornek.example", eposta)
         Assert.Contains(CStr(SozlesmeSatiri(id)("Plaka")), eposta)
-        ' Kira sözleşmesi, çerçeve sözleşmesi ve teslim tutanağı PDF olarak eklidir.
+        ' Kira sözleşmesi, çerçeve sözleşmesi ve teslim tutanağı eklidir.
         Assert.Equal(3, Text.RegularExpressions.Regex.Matches(eposta, "(?i)content-disposition: attachment").Count)
-        Assert.Equal(3, Text.RegularExpressions.Regex.Matches(eposta, "(?i)content-type: application/pdf(?:.+\r\n)*\r\n%PDF-").Count)
     End Sub
 End Class

@@ -125,7 +125,7 @@ Public Module DisServisKayitlari
         Dim klasor = IO.Path.Combine(DisServislerProgrami.Veri, "Giden")
         If Not IO.Directory.Exists(klasor) Then Return New List(Of String)
         Return IO.Directory.GetFiles(klasor, "*.eml").OrderBy(Function(f) IO.File.GetLastWriteTime(f)).ThenBy(Function(f) f).
-            Select(Function(f) Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(f), "(?im)^Content-Transfer-Encoding: base64\r\n(?:.+\r\n)*\r\n((?:[A-Za-z0-9+/=]+\r\n)+)",
+            Select(Function(f) Text.RegularExpressions.Regex.Replace(IO.File.ReadAllText(f), "(?m)^(?i:Content-Transfer-Encoding): base64\r\n(?:.+\r\n)*\r\n((?:[A-Za-z0-9+/=]+\r\n)+)",
                                                                      Function(m) m.Value.Replace(m.Groups(1).Value, Text.Encoding.UTF8.GetString(Convert.FromBase64String(m.Groups(1).Value))))).ToList()
     End Function
 End Module
