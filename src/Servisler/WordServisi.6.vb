@@ -165,9 +165,10 @@ Partial Public Class WordServisi
                             End Try
                         Next
 
-                        ' Any table containing ✓ counts as an earlier signature table and is
-                        ' deleted, including unrelated tables that happen to hold that character.
-                        Dim eskiImzaT = body.Descendants(Of Table)().Where(Function(t) t.InnerText.Contains("✓")).ToList()
+                        ' A table whose text starts with the signature table's first line is an
+                        ' earlier signature table and is deleted (the template table around it does
+                        ' not start so).
+                        Dim eskiImzaT = body.Descendants(Of Table)().Where(Function(t) t.InnerText.StartsWith("KİRALAYAN YETKİLİ ONAYI")).ToList()
                         For Each eski In eskiImzaT
                             Try
                                 eski.Remove()
@@ -226,7 +227,7 @@ Partial Public Class WordServisi
                             End Try
                         Next
 
-                        Dim eskiImzaT = body.Descendants(Of Table)().Where(Function(t) t.InnerText.Contains("✓")).ToList()
+                        Dim eskiImzaT = body.Descendants(Of Table)().Where(Function(t) t.InnerText.StartsWith("KİRALAYAN YETKİLİ ONAYI")).ToList()
                         For Each eski In eskiImzaT
                             Try
                                 eski.Remove()

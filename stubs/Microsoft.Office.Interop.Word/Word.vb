@@ -56,6 +56,9 @@ Namespace Microsoft.Office.Interop.Word
                     .RedirectStandardOutput = True,
                     .RedirectStandardError = True
                 }
+                ' LibreOffice reads file names in the locale's charset; a locale the machine lacks
+                ' (LANG=tr_TR.UTF-8 without the Turkish locale) leaves it unable to open "Yılmaz_...".
+                bilgi.EnvironmentVariables("LC_ALL") = "C.UTF-8"
                 bilgi.Arguments = $"-env:UserInstallation={New Uri(profil).AbsoluteUri} --headless --norestore --convert-to pdf --outdir ""{calisma}"" ""{Path.GetFullPath(_yol)}"""
                 Using islem = Process.Start(bilgi)
                     islem.StandardOutput.ReadToEnd()
