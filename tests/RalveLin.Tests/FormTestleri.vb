@@ -90,6 +90,13 @@ Public Class FormTestleri
             Assert.All(gorunen(), Function(i) VeritabaniModulu.SozlesmeDetayGetir(i)("FirmaAdi").ToString() = "Kuzey Nakliyat")
             f.txtArama.Text = "güney"
             Assert.Empty(gorunen())
+            f.txtArama.Text = ""
+            f.btnTabTumu.PerformClick()
+            f.dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("Id").Value) = biten).Selected = True
+            Dim sil = f.dgv.ContextMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(m) m.Text.Contains("Kalıcı Olarak Sil"))
+            Assert.Contains(MesajlariYakala(Sub() sil.PerformClick(), yanit:=DialogResult.Yes), Function(m) m.StartsWith("Sözleşme Silindi"))
+            Assert.DoesNotContain(biten, gorunen())
+            Assert.Null(VeritabaniModulu.SozlesmeDetayGetir(biten))
         End Using
     End Sub
 
@@ -122,6 +129,91 @@ Public Class FormTestleri
                                                                      End If
                                                                  End Sub)
             Assert.Equal({GetType(HakkindaForm), GetType(TalepForm)}, acilanlar.Select(Function(f) f.GetType()))
+        End Using
+    End Sub
+End Class
+
+Public Class EkranTestleri
+
+    <Fact>
+    Public Sub GirisBosVeHataliBilgiyiReddederDogruBilgiyleAcilir()
+        YeniVeritabani()
+        Using giris As New GirisForm()
+            giris.Show()
+            giris.txtKullanici.Text = " "
+            Assert.Equal({"Uyarı" & vbLf & "Lütfen kullanıcı adını girin!"}, MesajlariYakala(Sub() giris.btnGiris.PerformClick()))
+            giris.txtKullanici.Text = "admin"
+            giris.txtSifre.Text = ""
+            Assert.Equal({"Uyarı" & vbLf & "Lütfen şifrenizi girin!"}, MesajlariYakala(Sub() giris.btnGiris.PerformClick()))
+            giris.txtSifre.Text = "9999"
+            Assert.StartsWith("Giriş Başarısız" & vbLf & "Kullanıcı adı veya şifre hatalı!", MesajlariYakala(Sub() giris.btnGiris.PerformClick()).Single())
+            Assert.Equal(DialogResult.None, giris.DialogResult)
+
+            ' Kullanıcı yönetiminden dönünce ilk kullanıcı forma yeniden yazılır.
+            VeritabaniModulu.KullaniciGuncelle(1, "yonetici", "5678", "", "Yonetici")
+            MesajlariYakala(Sub() giris.btnSifreIslem.PerformClick(), Sub(d)
+                                                                          Assert.IsType(Of KullaniciYonetimForm)(d)
+                                                                          d.Close()
+                                                                      End Sub)
+            Assert.Equal("yonetici", giris.txtKullanici.Text)
+            Assert.Empty(MesajlariYakala(Sub() giris.btnGiris.PerformClick()))
+            Assert.Equal(DialogResult.OK, giris.DialogResult)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub AracListesiKiradakiniKirmiziBostakiniYesilBoyarSecilenAracFormaGelirAramaSuzer()
+        Dim kiradaki = OrnekSozlesme()
+        IslakImzaIleAktiflestir(kiradaki)
+        Dim kiradakiPlaka = SozlesmeSatiri(kiradaki)("Plaka").ToString()
+        VeritabaniModulu.AracKaydet("06 BOS 42", "Renault", "Kangoo", 2021, 12000, False, Date.Today.AddDays(-2), False, False, "Benzin")
+        Using f As New AracForm()
+            f.Show()
+            Dim satir = Function(plaka As String) f.dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) r.Cells("Plaka").Value.ToString() = plaka)
+            Assert.Equal(Color.LightCoral, satir(kiradakiPlaka).DefaultCellStyle.BackColor)
+            Assert.Equal(Color.LightGreen, satir("06 BOS 42").DefaultCellStyle.BackColor)
+            Assert.Equal(Color.DarkRed, satir("06 BOS 42").Cells("VizeDurum").Style.BackColor)
+
+            HucreyeTikla(f.dgv, satir("06 BOS 42"))
+            Assert.Equal("06 BOS 42", f.txtPlaka.Text)
+            Assert.Equal(12000D, f.numKm.Value)
+            Assert.Equal("Seçili Aracı Güncelle", f.btnKaydet.Text)
+
+            f.txtArama.Text = "renault kan"
+            Assert.Equal({"06 BOS 42"}, f.dgv.Rows.Cast(Of DataGridViewRow)().Select(Function(r) r.Cells("Plaka").Value.ToString()))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub YeniSozlesmeKaydedilirIslakImzaylaAktifTaslakOlarakBekliyorKalir()
+        OrnekSozlesme()
+        VeritabaniModulu.AracKaydet("35 YNI 35", "Fiat", "Doblo", 2024, 8000, True, Date.Today.AddYears(1), False, False, "Dizel")
+        Using f As New SozlesmeOlusturForm()
+            f.Show()
+            f.chkKabisBildir.Checked = False
+            f.cbArac.SelectedIndex = f.cbArac.FindStringExact("35 YNI 35")
+            Assert.Equal(8000D, f.numTeslimKm.Value)
+            f.txtSozlesmeNo.Text = "2026-77"
+            Dim secimler As New List(Of String)
+            Dim mesajlar = MesajlariYakala(Sub() f.btnKaydet.PerformClick(), Sub(d)
+                                                                                 secimler.Add(DirectCast(d, ImzaYontemiSecimForm).lblOzet.Text)
+                                                                                 DirectCast(d, ImzaYontemiSecimForm).btnManuelImza.PerformClick()
+                                                                             End Sub)
+            Assert.Contains("Arac: 35 YNI 35", secimler.Single())
+            Assert.Contains(mesajlar, Function(m) m.Contains("manuel (ıslak imza & kaşe) yöntemiyle aktifleştirildi"))
+            Assert.Equal(-1, f.cbArac.FindStringExact("35 YNI 35")) ' kiradaki araç artık listelenmez
+
+            Dim id = CInt(VeritabaniModulu.SozlesmeListele().AsEnumerable().First(Function(r) r("SozlesmeNo").ToString() = "2026-77")("Id"))
+            Dim satir = SozlesmeSatiri(id)
+            Assert.Equal("Aktif", satir("Durum"))
+            Assert.Equal("Islak Imzali", satir("OnayDurumu"))
+            Dim klasor = IO.Path.GetDirectoryName(Servisler.WordServisi.KiraSozlesmesiOlustur(id, False))
+            Assert.Equal(3, IO.Directory.GetFiles(klasor, "*.pdf").Length)
+
+            f.txtSozlesmeNo.Text = "2026-78"
+            mesajlar = MesajlariYakala(Sub() f.btnKaydet.PerformClick(), Sub(d) DirectCast(d, ImzaYontemiSecimForm).btnTaslak.PerformClick())
+            Assert.Contains(mesajlar, Function(m) m.StartsWith("Taslak Kaydedildi"))
+            Assert.Equal("Bekliyor", VeritabaniModulu.SozlesmeListele().AsEnumerable().First(Function(r) r("SozlesmeNo").ToString() = "2026-78")("Durum"))
         End Using
     End Sub
 End Class

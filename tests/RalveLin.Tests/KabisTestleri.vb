@@ -50,4 +50,35 @@ Public Class KabisTestleri
         Assert.Contains($"Plaka: {plaka}", kayit)
         Assert.Contains($"SozlesmeNo: {SozlesmeSatiri(id)("SozlesmeNo")}", kayit)
     End Sub
+
+    <Fact>
+    Public Sub ListeninKabisMenusuBildirirKopyalarElleIsaretlerVeSifirlar()
+        Dim id = OrnekSozlesme()
+        HesaplariKaydet()
+        Using f As New SozlesmeListeForm()
+            f.Show()
+            f.btnTabTumu.PerformClick()
+            f.dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("Id").Value) = id).Selected = True
+            Dim kabisDugmesi = f.pnlTop.Controls.OfType(Of Krypton.Toolkit.KryptonButton)().First(Function(b) b.Text.StartsWith("KABİS İşlemleri"))
+            Dim plaka = SozlesmeSatiri(id)("Plaka").ToString()
+
+            Dim mesajlar = MesajlariYakala(Sub() MenuOgesi(kabisDugmesi, "KABİS'e Otomatik Gönder").PerformClick(), yanit:=DialogResult.Yes)
+            Assert.Contains($"• Araç / Plaka: {plaka}", mesajlar(0))
+            Assert.StartsWith("KABİS Bildirimi Başarılı", mesajlar(1))
+            Assert.True(CBool(SozlesmeSatiri(id)("KabisBildirildi")))
+            Assert.Contains($"Plaka: {plaka}", IO.File.ReadAllText(IO.Path.Combine(DisServislerProgrami.Veri, "kabis.log")))
+
+            f.dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("Id").Value) = id).Selected = True
+            MesajlariYakala(Sub() MenuOgesi(kabisDugmesi, "Panoya Kopyala").PerformClick(), yanit:=DialogResult.No)
+            Assert.Contains($"Plaka: {plaka}{Environment.NewLine}Araç Marka/Model: Ford Transit", Clipboard.GetText())
+
+            ' Hayır, sonra Evet: bildirim durumu sıfırlanır; Evet: elle bildirildi işaretlenir.
+            f.dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("Id").Value) = id).Selected = True
+            MesajlariYakala(Sub() MenuOgesi(kabisDugmesi, "Bildirildi Olarak").PerformClick(), yanit:=DialogResult.No, sonrakiYanit:=DialogResult.Yes)
+            Assert.Equal("Bildirilmedi", SozlesmeSatiri(id)("KabisDurumu"))
+            f.dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("Id").Value) = id).Selected = True
+            MesajlariYakala(Sub() MenuOgesi(kabisDugmesi, "Bildirildi Olarak").PerformClick(), yanit:=DialogResult.Yes)
+            Assert.StartsWith("[+] Bildirildi (", SozlesmeSatiri(id)("KabisDurumu").ToString())
+        End Using
+    End Sub
 End Class

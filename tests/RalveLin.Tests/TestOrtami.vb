@@ -7,10 +7,11 @@ Public Module TestOrtami
     Private _sayac As Integer
 
     ''' <summary>
-    ''' Runs the action and answers every message box it shows with <paramref name="yanit"/>; returns
+    ''' Runs the action and answers its message boxes with <paramref name="yanit"/> (the second and
+    ''' later ones with <paramref name="sonrakiYanit"/> when given); returns
     ''' their texts. Any other dialog it opens is handed once to <paramref name="diyalog"/>.
     ''' </summary>
-    Public Function MesajlariYakala(islem As Action, Optional diyalog As Action(Of Form) = Nothing, Optional yanit As DialogResult = DialogResult.OK) As List(Of String)
+    Public Function MesajlariYakala(islem As Action, Optional diyalog As Action(Of Form) = Nothing, Optional yanit As DialogResult = DialogResult.OK, Optional sonrakiYanit As DialogResult? = Nothing) As List(Of String)
         Dim mesajlar As New List(Of String)
         Dim gorulen As New HashSet(Of Form)
         Using zamanlayici As New Timer With {.Interval = 50}
@@ -19,7 +20,7 @@ Public Module TestOrtami
                                                  If f.GetType().Name = "MessageBoxForm" Then
                                                      Dim metin = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                                      mesajlar.Add(f.Text & vbLf & CStr(metin?.GetValue(f)))
-                                                     f.DialogResult = yanit
+                                                     f.DialogResult = If(mesajlar.Count > 1, If(sonrakiYanit, yanit), yanit)
                                                      f.Close()
                                                  ElseIf f.Modal AndAlso diyalog IsNot Nothing AndAlso gorulen.Add(f) Then
                                                      diyalog(f)
@@ -54,6 +55,33 @@ Public Module TestOrtami
 
     Public Function SozlesmeSatiri(id As Integer) As DataRow
         Return VeritabaniModulu.SozlesmeListele().AsEnumerable().First(Function(r) CInt(r("Id")) = id)
+    End Function
+
+    ''' <summary>Raises the grid's CellClick for a row, as a mouse click on it does.</summary>
+    Public Sub HucreyeTikla(dgv As DataGridView, satir As DataGridViewRow)
+        satir.Selected = True
+        GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dgv, {New DataGridViewCellEventArgs(1, satir.Index)})
+    End Sub
+
+    ''' <summary>Clicks a button that drops down a menu, and returns the menu's item with the text.</summary>
+    Public Function MenuOgesi(dugme As Button, metin As String) As ToolStripItem
+        dugme.PerformClick()
+        ' Mono keeps every tool strip it made in ToolStripManager; the one just shown is open.
+        Dim seritler = DirectCast(GetType(ToolStripManager).GetField("toolstrips", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing), List(Of WeakReference))
+        Dim menu = seritler.Select(Function(w) TryCast(w.Target, ContextMenuStrip)).Last(Function(m) m IsNot Nothing AndAlso m.Visible)
+        menu.Close()
+        Return menu.Items.Cast(Of ToolStripItem)().First(Function(o) o.Text.Contains(metin))
+    End Function
+
+    ''' <summary>Activates a contract with a wet signature from the contract list, as a user does.</summary>
+    Public Function IslakImzaIleAktiflestir(id As Integer) As List(Of String)
+        Using f As New SozlesmeListeForm()
+            f.Show()
+            f.btnTabTumu.PerformClick()
+            f.dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("Id").Value) = id).Selected = True
+            Dim menu = f.dgv.ContextMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(m) m.Text.Contains("E-İmza Onayı"))
+            Return MesajlariYakala(Sub() menu.PerformClick(), Sub(d) DirectCast(d, ImzaYontemiSecimForm).btnManuelImza.PerformClick())
+        End Using
     End Function
 End Module
 

@@ -125,13 +125,7 @@ Public Class VeritabaniTestleri
         Dim id = OrnekSozlesme()
         Dim kiradaOnce = VeritabaniModulu.AracSayisiGetir(True)
         Dim aktifOnce = VeritabaniModulu.AktifSozlesmeSayisiGetir()
-        Using f As New SozlesmeListeForm()
-            f.Show()
-            f.dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("Id").Value) = id).Selected = True
-            Dim menu = f.dgv.ContextMenuStrip.Items.Cast(Of ToolStripItem)().First(Function(m) m.Text.Contains("E-İmza Onayı"))
-            Dim mesajlar = MesajlariYakala(Sub() menu.PerformClick(), Sub(d) DirectCast(d, ImzaYontemiSecimForm).btnManuelImza.PerformClick())
-            Assert.Contains(mesajlar, Function(m) m.Contains("manuel (ıslak imza & kaşe) olarak aktifleştirildi"))
-        End Using
+        Assert.Contains(IslakImzaIleAktiflestir(id), Function(m) m.Contains("manuel (ıslak imza & kaşe) olarak aktifleştirildi"))
         Dim satir = SozlesmeSatiri(id)
         Assert.Equal("Aktif", satir("Durum"))
         Assert.Equal("Islak Imzali", satir("OnayDurumu"))
