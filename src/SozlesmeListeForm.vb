@@ -321,7 +321,7 @@ Public Class SozlesmeListeForm
                 ' OnayDurumu sütunu renklendirmesi
                 If dgv.Columns.Contains("OnayDurumu") AndAlso row.Cells("OnayDurumu").Value IsNot Nothing Then
                     Dim onayText As String = row.Cells("OnayDurumu").Value.ToString()
-                    If onayText.Contains("SMS Onaylı") Then
+                    If onayText.Contains("SMS Onayli") Then
                         row.Cells("OnayDurumu").Style.ForeColor = Color.FromArgb(20, 90, 50) ' Yeşil
                         row.Cells("OnayDurumu").Style.Font = New Font(dgv.Font, FontStyle.Bold)
                     ElseIf onayText.Contains("Bekliyor") Then

@@ -152,13 +152,29 @@ Namespace Krypton.Toolkit
             End Get
             Set(value As String)
                 _extraText = If(value, "")
+                ' The main text moves up to leave the lower half to the extra text.
+                If _extraText <> "" AndAlso TypeOf _owner Is ButtonBase Then DirectCast(_owner, ButtonBase).TextAlign = ContentAlignment.TopCenter
                 _owner.Invalidate()
             End Set
         End Property
     End Class
 
+    ''' <summary>
+    ''' A form laid out at the designer's sizes: Mono measures its stand-in for the 8.25 pt default
+    ''' font larger than Windows does, and font auto-scaling would push controls past the edges of
+    ''' forms whose code sets their size afterwards.
+    ''' </summary>
     Public Class KryptonForm
         Inherits Form
+
+        Protected Overrides Sub ScaleControl(factor As SizeF, specified As BoundsSpecified)
+        End Sub
+
+        Protected Overrides ReadOnly Property ScaleChildren As Boolean
+            Get
+                Return False
+            End Get
+        End Property
     End Class
 
     Public Class KryptonPanel

@@ -54,6 +54,12 @@ Public Class NetgsmTestleri
         Assert.Equal("Onaylandi", satir("EYetkiliOnayDurumu"))
         Assert.Equal("05321234567", satir("EOnayTelefon"))
         Assert.Equal({"Başarılı", "Başarılı"}, SmsLoglari(id).Select(Function(r) CStr(r("Durum"))))
+        Using liste As New SozlesmeListeForm()
+            liste.Show()
+            Dim hucre = liste.dgv.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("Id").Value) = id).Cells("OnayDurumu")
+            Assert.StartsWith("[+] SMS Onayli (", hucre.Value.ToString())
+            Assert.Equal(Color.FromArgb(20, 90, 50), hucre.Style.ForeColor)
+        End Using
 
         ' İmzalı belgeler arka planda müşterinin adresine gider.
         Bekle(Function() GidenEpostalar().Count > epostalar)
