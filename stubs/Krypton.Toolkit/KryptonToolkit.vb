@@ -36,9 +36,22 @@ Namespace Krypton.Toolkit
         Private _multiLine As InheritBool
         Private _drawBorders As PaletteDrawBorders
 
-        Public Sub New(uygula As Action(Of PaletteValues))
+        Public Sub New(Optional uygula As Action(Of PaletteValues) = Nothing)
             _uygula = uygula
         End Sub
+
+        ''' <summary>Colour and font set on a text state become the control's ForeColor and Font.</summary>
+        Friend Shared Function Metin(c As Control) As Action(Of PaletteValues)
+            Return Sub(p)
+                       If p.Color1 <> Color.Empty Then c.ForeColor = p.Color1
+                       If p.Font IsNot Nothing Then c.Font = p.Font
+                   End Sub
+        End Function
+
+        ''' <summary>The first colour set on a back state becomes the control's BackColor.</summary>
+        Friend Shared Function Arka(c As Control) As Action(Of PaletteValues)
+            Return Sub(p) If p.Color1 <> Color.Empty Then c.BackColor = p.Color1
+        End Function
 
         Public Property Color1 As Color
             Get
@@ -46,7 +59,7 @@ Namespace Krypton.Toolkit
             End Get
             Set(value As Color)
                 _color1 = value
-                _uygula(Me)
+                _uygula?.Invoke(Me)
             End Set
         End Property
 
@@ -56,7 +69,7 @@ Namespace Krypton.Toolkit
             End Get
             Set(value As Color)
                 _color2 = value
-                _uygula(Me)
+                _uygula?.Invoke(Me)
             End Set
         End Property
 
@@ -66,7 +79,7 @@ Namespace Krypton.Toolkit
             End Get
             Set(value As Font)
                 _font = value
-                _uygula(Me)
+                _uygula?.Invoke(Me)
             End Set
         End Property
 
@@ -76,7 +89,7 @@ Namespace Krypton.Toolkit
             End Get
             Set(value As InheritBool)
                 _multiLine = value
-                _uygula(Me)
+                _uygula?.Invoke(Me)
             End Set
         End Property
 
@@ -86,7 +99,7 @@ Namespace Krypton.Toolkit
             End Get
             Set(value As PaletteDrawBorders)
                 _drawBorders = value
-                _uygula(Me)
+                _uygula?.Invoke(Me)
             End Set
         End Property
     End Class
@@ -96,7 +109,7 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property ShortText As PaletteValues
         Public ReadOnly Property LongText As PaletteValues
 
-        Public Sub New(icerik As Action(Of PaletteValues), kisaMetin As Action(Of PaletteValues), uzunMetin As Action(Of PaletteValues))
+        Public Sub New(Optional icerik As Action(Of PaletteValues) = Nothing, Optional kisaMetin As Action(Of PaletteValues) = Nothing, Optional uzunMetin As Action(Of PaletteValues) = Nothing)
             MyBase.New(icerik)
             ShortText = New PaletteValues(kisaMetin)
             LongText = New PaletteValues(uzunMetin)
@@ -114,8 +127,7 @@ Namespace Krypton.Toolkit
         Public Property HeaderColumn As PaletteState
 
         Public Sub New(Optional uygula As Action(Of PaletteValues) = Nothing)
-            MyBase.New(If(uygula, Sub(p)
-                                  End Sub))
+            MyBase.New(uygula)
         End Sub
     End Class
 
@@ -233,12 +245,7 @@ Namespace Krypton.Toolkit
             AutoSize = True
             BackColor = Color.Transparent
             Values = New KryptonValues(Me)
-            StateCommon.ShortText = New PaletteValues(AddressOf MetinUygula)
-        End Sub
-
-        Private Sub MetinUygula(p As PaletteValues)
-            If p.Color1 <> Color.Empty Then ForeColor = p.Color1
-            If p.Font IsNot Nothing Then Font = p.Font
+            StateCommon.ShortText = New PaletteValues(PaletteValues.Metin(Me))
         End Sub
     End Class
 
@@ -252,15 +259,9 @@ Namespace Krypton.Toolkit
             FlatStyle = FlatStyle.Flat
             UseVisualStyleBackColor = False
             Values = New KryptonValues(Me)
-            StateCommon.Back = New PaletteValues(Sub(p) If p.Color1 <> Color.Empty Then BackColor = p.Color1)
+            StateCommon.Back = New PaletteValues(PaletteValues.Arka(Me))
             StateCommon.Border = New PaletteValues(Sub(p) If p.Color1 <> Color.Empty Then FlatAppearance.BorderColor = p.Color1)
-            StateCommon.Content = New PaletteContent(Sub(p)
-                                                     End Sub,
-                                                     Sub(p)
-                                                         If p.Color1 <> Color.Empty Then ForeColor = p.Color1
-                                                         If p.Font IsNot Nothing Then Font = p.Font
-                                                     End Sub,
-                                                     Sub(p) Invalidate())
+            StateCommon.Content = New PaletteContent(kisaMetin:=PaletteValues.Metin(Me), uzunMetin:=Sub(p) Invalidate())
         End Sub
 
         Protected Overrides Sub OnPaint(e As PaintEventArgs)
@@ -318,10 +319,7 @@ Namespace Krypton.Toolkit
         Public Sub New()
             AutoSize = True
             Values = New KryptonValues(Me)
-            StateCommon.ShortText = New PaletteValues(Sub(p)
-                                                          If p.Color1 <> Color.Empty Then ForeColor = p.Color1
-                                                          If p.Font IsNot Nothing Then Font = p.Font
-                                                      End Sub)
+            StateCommon.ShortText = New PaletteValues(PaletteValues.Metin(Me))
         End Sub
     End Class
 
@@ -331,13 +329,8 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property StateCommon As New PaletteState()
 
         Public Sub New()
-            StateCommon.Back = New PaletteValues(Sub(p) If p.Color1 <> Color.Empty Then BackColor = p.Color1)
-            StateCommon.Content = New PaletteContent(Sub(p)
-                                                         If p.Color1 <> Color.Empty Then ForeColor = p.Color1
-                                                         If p.Font IsNot Nothing Then Font = p.Font
-                                                     End Sub, Sub(p)
-                                                              End Sub, Sub(p)
-                                                                       End Sub)
+            StateCommon.Back = New PaletteValues(PaletteValues.Arka(Me))
+            StateCommon.Content = New PaletteContent(PaletteValues.Metin(Me))
         End Sub
     End Class
 
@@ -347,10 +340,8 @@ Namespace Krypton.Toolkit
         Public ReadOnly Property StateCommon As New PaletteState()
 
         Public Sub New()
-            StateCommon.Back = New PaletteValues(Sub(p) If p.Color1 <> Color.Empty Then BackColor = p.Color1)
-            StateCommon.Content = New PaletteContent(Sub(p) If p.Font IsNot Nothing Then Font = p.Font, Sub(p)
-                                                                                                       End Sub, Sub(p)
-                                                                                                                End Sub)
+            StateCommon.Back = New PaletteValues(PaletteValues.Arka(Me))
+            StateCommon.Content = New PaletteContent(PaletteValues.Metin(Me))
         End Sub
     End Class
 
@@ -380,13 +371,9 @@ Namespace Krypton.Toolkit
 
         Public Sub New()
             StateCommon.DataCell = New PaletteState()
-            StateCommon.DataCell.Content = New PaletteContent(Sub(p) If p.Font IsNot Nothing Then DefaultCellStyle.Font = p.Font, Sub(p)
-                                                                                                                                 End Sub, Sub(p)
-                                                                                                                                          End Sub)
+            StateCommon.DataCell.Content = New PaletteContent(Sub(p) If p.Font IsNot Nothing Then DefaultCellStyle.Font = p.Font)
             StateCommon.HeaderColumn = New PaletteState()
-            StateCommon.HeaderColumn.Content = New PaletteContent(Sub(p) If p.Font IsNot Nothing Then ColumnHeadersDefaultCellStyle.Font = p.Font, Sub(p)
-                                                                                                                                                 End Sub, Sub(p)
-                                                                                                                                                          End Sub)
+            StateCommon.HeaderColumn.Content = New PaletteContent(Sub(p) If p.Font IsNot Nothing Then ColumnHeadersDefaultCellStyle.Font = p.Font)
         End Sub
     End Class
 

@@ -196,7 +196,8 @@ Namespace Global.System.Data.OleDb
             If tur Is GetType(DateTime) AndAlso TypeOf ham Is String Then
                 Return DateTime.Parse(CStr(ham), CultureInfo.InvariantCulture)
             End If
-            If tur Is GetType(Byte()) OrElse tur Is GetType(String) Then Return If(TypeOf ham Is Byte() OrElse tur Is GetType(Byte()), ham, Convert.ToString(ham, CultureInfo.InvariantCulture))
+            If tur Is GetType(Byte()) Then Return ham
+            If tur Is GetType(String) Then Return Convert.ToString(ham, CultureInfo.InvariantCulture)
             Return Convert.ChangeType(ham, tur, CultureInfo.InvariantCulture)
         End Function
 
