@@ -5,6 +5,10 @@ Public Class AracForm
     ''' Zero means no vehicle is loaded in the form.
     ''' </summary>
     Private _seciliAracId As Integer = 0
+    ''' <summary>
+    ''' The bold font of the inspection warning cells, made once on the first binding.
+    ''' </summary>
+    Private _kalinFont As System.Drawing.Font
 
     Public Sub New()
         InitializeComponent()
@@ -18,10 +22,10 @@ Public Class AracForm
         ' Arama bileşenleri kutu içine taşınır
         grpAramaWrapper.Size = New System.Drawing.Size(txtArama.Width + 20, 85)
 
-        grpAramaWrapper.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-        ' The position is computed from the panel width at load; the Top|Right anchor then
-        ' keeps it 20 px from the right edge as the form resizes.
-        grpAramaWrapper.Location = New System.Drawing.Point(pnlTop.Width - grpAramaWrapper.Width - 20, 20)
+        grpAramaWrapper.Anchor = AnchorStyles.Top Or AnchorStyles.Left
+        ' It takes the designer's place of the search controls, right of the buttons, so it never
+        ' covers them whatever the form's width.
+        grpAramaWrapper.Location = New System.Drawing.Point(btnKaydet.Right + 20, 20)
 
         lblArama.Location = New System.Drawing.Point(10, 5)
         txtArama.Location = New System.Drawing.Point(10, 28)
@@ -37,7 +41,9 @@ Public Class AracForm
     End Sub
 
     Private Sub Yenile()
-        ' The old source is dropped first so the grid rebuilds its columns from the new table.
+        ' The old source is dropped first so the grid rebuilds its columns from the new table;
+        ' the search filter carries over to it.
+        Dim oncekiFiltre As String = If(TryCast(dgv.DataSource, DataTable)?.DefaultView.RowFilter, "")
         dgv.DataSource = Nothing
         Dim dt As DataTable = VeritabaniModulu.AracListele()
 
@@ -51,6 +57,7 @@ Public Class AracForm
             r("AramaMetni") = (r("Plaka").ToString() & r("Marka").ToString() & r("Model").ToString()).Replace(" ", "").ToLower()
         Next
 
+        dt.DefaultView.RowFilter = oncekiFiltre
         dgv.DataSource = dt
         ' The designer's Fill mode is switched off here because the fixed widths set below
         ' would not hold under Fill.
@@ -59,6 +66,7 @@ Public Class AracForm
         ' --- SÜTUN GÖRÜNÜMÜ, BAŞLIK İSİMLENDİRME VE SIRALAMA ---
         If dgv.Columns.Contains("Id") Then dgv.Columns("Id").Visible = False
         If dgv.Columns.Contains("Silindi") Then dgv.Columns("Silindi").Visible = False
+        If dgv.Columns.Contains("AramaMetni") Then dgv.Columns("AramaMetni").Visible = False
 
         ' Genişliklerin Düzenlenmesi
         If dgv.Columns.Contains("Plaka") Then dgv.Columns("Plaka").Width = 100
@@ -102,12 +110,12 @@ Public Class AracForm
 
         ' SIRALAMA (vize ve kayıt tarihi sütunlarını ekranda sona taşır)
         Try
-            ' Each DisplayIndex assignment shifts the other columns, so this order leaves the
-            ' last three positions as VizeBitis, VizeDurum, KayitTarihi. With 15 columns they
-            ' get 12, 13 and 14.
+            ' Each column in turn is moved to the last position, which shifts the ones moved
+            ' before it one slot left, so the last three positions end up as VizeBitis,
+            ' VizeDurum, KayitTarihi. With 15 columns they get 12, 13 and 14.
             Dim sonIndex As Integer = dgv.Columns.Count
-            If dgv.Columns.Contains("VizeBitis") Then dgv.Columns("VizeBitis").DisplayIndex = sonIndex - 3
-            If dgv.Columns.Contains("VizeDurum") Then dgv.Columns("VizeDurum").DisplayIndex = sonIndex - 2
+            If dgv.Columns.Contains("VizeBitis") Then dgv.Columns("VizeBitis").DisplayIndex = sonIndex - 1
+            If dgv.Columns.Contains("VizeDurum") Then dgv.Columns("VizeDurum").DisplayIndex = sonIndex - 1
             If dgv.Columns.Contains("KayitTarihi") Then dgv.Columns("KayitTarihi").DisplayIndex = sonIndex - 1
         Catch
         End Try
@@ -137,6 +145,7 @@ Public Class AracForm
             dgv.Columns("KiradaMi").Visible = False
         End If
 
+        If _kalinFont Is Nothing Then _kalinFont = New System.Drawing.Font(dgv.Font, System.Drawing.FontStyle.Bold)
         ' A DBNull KiradaMi value counts as not rented, so the row is painted green.
         For Each row As DataGridViewRow In dgv.Rows
             ' --- DURUM RENKLENDİRME ---
@@ -157,10 +166,10 @@ Public Class AracForm
                 If durum.Contains("Gecikti") OrElse durum.Contains("Bitiyor") Then
                     row.Cells("VizeDurum").Style.ForeColor = System.Drawing.Color.White
                     row.Cells("VizeDurum").Style.BackColor = System.Drawing.Color.DarkRed
-                    row.Cells("VizeDurum").Style.Font = New System.Drawing.Font(dgv.Font, System.Drawing.FontStyle.Bold)
+                    row.Cells("VizeDurum").Style.Font = _kalinFont
                 ElseIf durum.Contains("Kaldı") Then
                     ' Yalnızca kalın vurgu
-                    row.Cells("VizeDurum").Style.Font = New System.Drawing.Font(dgv.Font, System.Drawing.FontStyle.Bold)
+                    row.Cells("VizeDurum").Style.Font = _kalinFont
                 End If
             End If
         Next

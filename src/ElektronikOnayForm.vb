@@ -14,6 +14,10 @@ Public Class ElektronikOnayForm
     Private _olusturulanKodCerceve As String = ""
     Private _kalanSaniye As Integer = 0
     Private _onayTarihi As Date
+    ''' <summary>
+    ''' The customer's number that the step-2 codes were last sent to; the approval records it.
+    ''' </summary>
+    Private _kodGonderilenTelefon As String = ""
 
     Private _yetkiliOnayKodu As String = ""
     ''' <summary>
@@ -200,7 +204,7 @@ Public Class ElektronikOnayForm
             End If
 
             _onayTarihi = Date.Now
-            Dim girilmisTelefon As String = txtTelefon.Text.Replace(" ", "").Replace("-", "").Replace("(", "").Replace(")", "")
+            Dim girilmisTelefon As String = _kodGonderilenTelefon
 
             'Eğer yetkili aşamasında bir şekilde dolamadıysa yetkili verilerini yedek olarak atıyoruz
             If Not _yetkiliOnayTarihi.HasValue Then
@@ -209,8 +213,9 @@ Public Class ElektronikOnayForm
                 _yetkiliOnayKodu = "ONAY"
             End If
 
-            ' The row is updated before signatures are added. If the signing step throws, the
-            ' outer Catch reports it after the contract is already recorded as approved.
+            ' The row is updated before signatures are added. If a later step throws, the Catch
+            ' reports that the approval is recorded and still returns OK.
+            Dim onayKaydedildi As Boolean = False
             Try
                 'ADIM 1: Sözleşmeleri Aktif, Onaylandı yap (Henüz Word'e imza basmıyoruz)
                 Using conn As New OleDb.OleDbConnection(VeritabaniModulu.BaglantiDizisi)
@@ -231,6 +236,7 @@ Public Class ElektronikOnayForm
 
                     conn.Open()
                     cmdSoz.ExecuteNonQuery()
+                    onayKaydedildi = True
                 End Using
 
                 'ADIM 2: Veritabanı durumu güncellendikten sonra Word'e tüm imzaları basıyoruz ve dosyaya gömüyoruz
@@ -269,7 +275,14 @@ Public Class ElektronikOnayForm
                 Me.DialogResult = DialogResult.OK
                 Me.Close()
             Catch ex As Exception
+                If onayKaydedildi Then
+                    MessageBox.Show("Sözleşme onayı kaydedildi, ancak imzalar belgelere eklenemedi: " & ex.Message, "Uyarı", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                    Me.DialogResult = DialogResult.OK
+                    Me.Close()
+                    Return
+                End If
                 MessageBox.Show("Veritabanına kaydedilirken hata oluştu: " & ex.Message, "Hata", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Timer1.Start()
             End Try
         End If
     End Sub
@@ -307,6 +320,7 @@ Public Class ElektronikOnayForm
             'Aşama 2: Müşteriye iki farklı kod gidecek (Kira ve Çerçeve)
             _olusturulanKodKira = GuvenliKodUret()
             _olusturulanKodCerceve = GuvenliKodUret()
+            _kodGonderilenTelefon = telNo
             ' The two customer codes must differ, so each contract is confirmed by its own code.
             While _olusturulanKodCerceve = _olusturulanKodKira
                 _olusturulanKodCerceve = GuvenliKodUret()

@@ -50,11 +50,11 @@ Public Class GirisForm
             kyForm.ShowDialog(Me)
         End Using
 
-        ' Kullanıcı bilgilerini yeniden yükle
+        ' Kullanıcı adını yeniden yükle; şifreyi kullanıcı kendisi girer
         Dim dt As DataTable = KullaniciListele()
         If dt.Rows.Count > 0 Then
             txtKullanici.Text = dt.Rows(0)("KullaniciAdi").ToString()
-            txtSifre.Text = dt.Rows(0)("Sifre").ToString()
+            txtSifre.Clear()
         End If
     End Sub
 

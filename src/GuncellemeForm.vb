@@ -8,7 +8,7 @@ Public Class GuncellemeForm
     Dim _setupHedef As String
     Dim _webClient As WebClient
 
-    Public Sub New(ByVal yeniSurum As String, Optional ByVal indirmeUrl As String = "http://guncelleme.example/uygulamalar/Kiralama/setup.exe")
+    Public Sub New(ByVal yeniSurum As String, Optional ByVal indirmeUrl As String = "https://guncelleme.example/uygulamalar/Kiralama/setup.exe")
         InitializeComponent()
         _yeniSurum = yeniSurum
         _indirmeUrl = indirmeUrl
@@ -22,7 +22,7 @@ Public Class GuncellemeForm
     End Sub
 
     Private Sub WebClient_DownloadFileCompleted(sender As Object, e As System.ComponentModel.AsyncCompletedEventArgs)
-        If e.Error IsNot Nothing Then
+        If e.Error IsNot Nothing AndAlso Not e.Cancelled Then
             MessageBox.Show("İndirme sırasında hata oluştu: " & e.Error.Message, "Hata", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Me.Close()
             Return

@@ -22,8 +22,8 @@ Public Class ImzaYontemiSecimForm
         ' Özet etiketini doldur
         Dim kabisKisa As String = ""
         If Not String.IsNullOrWhiteSpace(kabisMesaji) Then
-            ' Only CRLF pairs become spaces, so a bare LF still breaks the line.
-            kabisKisa = " | KABIS: " & kabisMesaji.Replace(vbCrLf, " ").Trim()
+            ' CRLF pairs, and bare LF or CR characters, become spaces.
+            kabisKisa = " | KABIS: " & kabisMesaji.Replace(vbCrLf, " ").Replace(vbLf, " ").Replace(vbCr, " ").Trim()
         End If
         lblOzet.Values.Text = $"Musteri: {musteriAdi}   |   Arac: {plaka}{vbCrLf}Kira Bedeli: {kiraBedeli}{kabisKisa}"
     End Sub

@@ -106,6 +106,7 @@ Partial Class KullaniciYonetimForm
         '
         Me.txtSifre.Location = New System.Drawing.Point(420, 12)
         Me.txtSifre.Name = "txtSifre"
+        Me.txtSifre.PasswordChar = Global.Microsoft.VisualBasic.ChrW(9679)
         Me.txtSifre.Size = New System.Drawing.Size(180, 27)
         '
         'lblAdSoyad

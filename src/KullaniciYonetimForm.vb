@@ -26,9 +26,10 @@ Public Class KullaniciYonetimForm
         Dim dt = VeritabaniModulu.KullaniciListele()
         dgvKullanicilar.DataSource = dt
 
-        ' Sütun başlıkları (varsa)
+        ' Sütun başlıkları (varsa); şifreler listede gösterilmez
         If dgvKullanicilar.Columns.Contains("Sifre") Then
             dgvKullanicilar.Columns("Sifre").HeaderText = "Şifre"
+            dgvKullanicilar.Columns("Sifre").Visible = False
         End If
         If dgvKullanicilar.Columns.Contains("KullaniciAdi") Then
             dgvKullanicilar.Columns("KullaniciAdi").HeaderText = "Kullanıcı Adı"

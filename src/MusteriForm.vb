@@ -13,10 +13,10 @@ Public Class MusteriForm
         Dim arkaPanel As New KryptonGroupBox
         arkaPanel.Values.Heading = "Hızlı Arama"
         arkaPanel.Size = New Size(txtArama.Width + 20, 85)
-        arkaPanel.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-        ' The position is taken from the panel width at load time. The Right anchor keeps it in
-        ' place when the window is resized.
-        arkaPanel.Location = New Point(pnlTop.Width - arkaPanel.Width - 20, 20)
+        arkaPanel.Anchor = AnchorStyles.Top Or AnchorStyles.Left
+        ' It takes the designer's place of the search controls, right of the Save and Clear
+        ' buttons, so it never covers them whatever the window's width.
+        arkaPanel.Location = New Point(btnKaydet.Right + 20, 20)
         lblArama.Location = New Point(10, 5)
         txtArama.Location = New Point(10, 28)
         ' Adding these to the group box moves them out of pnlTop.
@@ -28,7 +28,8 @@ Public Class MusteriForm
     End Sub
 
     Private Sub Yenile()
-        ' DataTable binding'i temizle
+        ' DataTable binding'i temizle (arama süzgeci yeni tabloda da geçerli kalır)
+        Dim oncekiFiltre As String = If(TryCast(dgv.DataSource, DataTable)?.DefaultView.RowFilter, "")
         dgv.DataSource = Nothing
 
         ' Veritabanından tabloyu çekiyoruz
@@ -48,10 +49,12 @@ Public Class MusteriForm
             r("AramaMetni") = (r("FirmaAdi").ToString() & r("Yetkili").ToString() & r("VergiNo").ToString() & r("Telefon").ToString()).Replace(" ", "").ToLower()
         Next
 
+        dt.DefaultView.RowFilter = oncekiFiltre
         dgv.DataSource = dt
 
-        ' DataGridView üzerindeki id sütununu gizleyelim
+        ' DataGridView üzerindeki id ve arama sütunlarını gizleyelim
         If dgv.Columns.Contains("Id") Then dgv.Columns("Id").Visible = False
+        If dgv.Columns.Contains("AramaMetni") Then dgv.Columns("AramaMetni").Visible = False
         If dgv.Columns.Contains("Silindi") Then dgv.Columns("Silindi").Visible = False
 
         ' Every refresh drops back to new-record mode, so a later save cannot overwrite the old

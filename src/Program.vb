@@ -15,7 +15,9 @@ Module Program
             ' Veri Tabanı
             Try
                 VeritabaniModulu.VeritabaniniHazirla()
-            Catch
+            Catch ex As Exception
+                MessageBox.Show("Veritabanı hazırlanamadı, program kapatılıyor: " & vbCrLf & ex.Message, "Hata", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Return
             End Try
 
             ' Eski Şablonları Temizle/Yenile

@@ -141,6 +141,7 @@ Public Class SozlesmeListeForm
     Private Sub Yenile(Optional ByVal kullaniciyaMesajVer As Boolean = True)
         Try
             ' Veri kaynağını temizle
+            Dim oncekiFiltre As String = If(TryCast(dgv.DataSource, DataTable)?.DefaultView.RowFilter, "")
             dgv.DataSource = Nothing
 
             ' Tüm sözleşmeleri veritabanından çek
@@ -161,7 +162,8 @@ Public Class SozlesmeListeForm
                 row("AramaMetni") = (row("FirmaAdi").ToString() & row("Plaka").ToString() & row("Durum").ToString()).Replace(" ", "").ToLower()
             Next
 
-            ' Gridi doldur
+            ' Gridi doldur; sekme ve arama süzgeci yeni tabloda da geçerli kalır
+            dt.DefaultView.RowFilter = oncekiFiltre
             dgv.DataSource = dt
 
             ' Sütun niteliklerini ayarla
@@ -174,6 +176,7 @@ Public Class SozlesmeListeForm
                 dgv.Columns("Id").Width = 50
             End If
             If dgv.Columns.Contains("MusteriId") Then dgv.Columns("MusteriId").Visible = False
+            If dgv.Columns.Contains("AramaMetni") Then dgv.Columns("AramaMetni").Visible = False
             If dgv.Columns.Contains("AracId") Then dgv.Columns("AracId").Visible = False
 
             If dgv.Columns.Contains("FirmaAdi") Then
@@ -441,7 +444,9 @@ Public Class SozlesmeListeForm
             ' Kira Sozlesmesini ac
             Try
                 Process.Start(New ProcessStartInfo(pdfDosyaYolu) With {.UseShellExecute = True})
-            Catch
+            Catch ex As Exception
+                MessageBox.Show($"Belge hazırlandı ancak açılamadı: {ex.Message}{vbCrLf}{vbCrLf}Belge:{vbCrLf}{pdfDosyaYolu}", "Belge Açılamadı", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Return
             End Try
 
             MessageBox.Show($"1. KİRA SÖZLEŞMESİ (EK-1 PROTOKOL) başarıyla açıldı!{vbCrLf}{vbCrLf}Müşteri: {musteri}{vbCrLf}Plaka: {plaka}{vbCrLf}{vbCrLf}Açılan Belge:{vbCrLf}{pdfDosyaYolu}", "Belge Açıldı", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -495,7 +500,9 @@ Public Class SozlesmeListeForm
             ' Cerceve Sozlesmesini ac
             Try
                 Process.Start(New ProcessStartInfo(pdfDosyaYolu) With {.UseShellExecute = True})
-            Catch
+            Catch ex As Exception
+                MessageBox.Show($"Belge hazırlandı ancak açılamadı: {ex.Message}{vbCrLf}{vbCrLf}Belge:{vbCrLf}{pdfDosyaYolu}", "Belge Açılamadı", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Return
             End Try
 
             MessageBox.Show($"2. OPERASYONEL ARAÇ KİRALAMA ÇERÇEVE SÖZLEŞMESİ başarıyla açıldı!{vbCrLf}{vbCrLf}Müşteri: {musteri}{vbCrLf}Plaka: {plaka}{vbCrLf}{vbCrLf}Açılan Belge:{vbCrLf}{pdfDosyaYolu}", "Belge Açıldı", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -564,13 +571,17 @@ Public Class SozlesmeListeForm
             ' Kira Sözleşmesini aç
             Try
                 Process.Start(New ProcessStartInfo(kiraPdf) With {.UseShellExecute = True})
-            Catch
+            Catch ex As Exception
+                MessageBox.Show($"Belge hazırlandı ancak açılamadı: {ex.Message}{vbCrLf}{vbCrLf}Belge:{vbCrLf}{kiraPdf}", "Belge Açılamadı", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Return
             End Try
 
             ' Çerçeve Sözleşmesini aç
             Try
                 Process.Start(New ProcessStartInfo(cerceevePdf) With {.UseShellExecute = True})
-            Catch
+            Catch ex As Exception
+                MessageBox.Show($"Belge hazırlandı ancak açılamadı: {ex.Message}{vbCrLf}{vbCrLf}Belge:{vbCrLf}{cerceevePdf}", "Belge Açılamadı", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Return
             End Try
 
             MessageBox.Show($"Her iki sözleşme de başarıyla açıldı!{vbCrLf}{vbCrLf}Müşteri: {musteri}{vbCrLf}Plaka: {plaka}{vbCrLf}{vbCrLf}1. Kira Sözleşmesi:{vbCrLf}{kiraPdf}{vbCrLf}{vbCrLf}2. Çerçeve Sözleşmesi:{vbCrLf}{cerceevePdf}", "İki Sözleşme de Açıldı", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -632,9 +643,15 @@ Public Class SozlesmeListeForm
         Dim musteri As String = row.Cells("FirmaAdi").Value.ToString()
 
         Try
-            ' Nothing is launched here, unlike the contract handlers. The returned path is only
-            ' shown in the message.
-            Dim dosyaYolu As String = Servisler.WordServisi.TeslimTutanagiOlustur(id, True)
+            ' The document is launched here, as in the contract handlers, so a failed launch is
+            ' reported instead of the success message.
+            Dim dosyaYolu As String = Servisler.WordServisi.TeslimTutanagiOlustur(id, False)
+            Try
+                Process.Start(New ProcessStartInfo(dosyaYolu) With {.UseShellExecute = True})
+            Catch ex As Exception
+                MessageBox.Show($"Belge hazırlandı ancak açılamadı: {ex.Message}{vbCrLf}{vbCrLf}Belge:{vbCrLf}{dosyaYolu}", "Belge Açılamadı", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                Return
+            End Try
             MessageBox.Show($"Teslim ve Kontrol Tutanagi basariyla olusturuldu ve acildi!{vbCrLf}{vbCrLf}Musteri: {musteri}{vbCrLf}Plaka: {plaka}{vbCrLf}{vbCrLf}Dosya Yolu:{vbCrLf}{dosyaYolu}", "Tutanak Hazir", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             MessageBox.Show("Teslim Tutanagi hazirlanirken hata olustu: " & ex.Message, "Hata", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -999,12 +1016,12 @@ Public Class SozlesmeListeForm
     End Sub
 
     ''' <summary>
-    ''' A blank or missing path is skipped silently. When the "print" verb fails, for example
-    ''' because no print handler is registered for the file type, the file is opened normally
-    ''' instead, and that failure is also ignored.
+    ''' A blank or missing path throws. When the "print" verb fails, for example because no print
+    ''' handler is registered for the file type, the file is opened normally instead; if that
+    ''' fails too, its error reaches the caller, which then reports that nothing was printed.
     ''' </summary>
     Private Sub BelgeYazdir(ByVal dosyaYolu As String)
-        If String.IsNullOrWhiteSpace(dosyaYolu) OrElse Not File.Exists(dosyaYolu) Then Return
+        If String.IsNullOrWhiteSpace(dosyaYolu) OrElse Not File.Exists(dosyaYolu) Then Throw New FileNotFoundException("Yazdırılacak belge bulunamadı.", dosyaYolu)
         Try
             Dim psi As New ProcessStartInfo() With {
                 .FileName = dosyaYolu,
@@ -1015,11 +1032,8 @@ Public Class SozlesmeListeForm
             }
             Process.Start(psi)
         Catch ex As Exception
-            ' Verb print desteklemiyorsa standart aç
-            Try
-                Process.Start(New ProcessStartInfo(dosyaYolu) With {.UseShellExecute = True})
-            Catch
-            End Try
+            ' Verb print desteklemiyorsa standart aç (bu da olmazsa hata çağırana iletilir)
+            Process.Start(New ProcessStartInfo(dosyaYolu) With {.UseShellExecute = True})
         End Try
     End Sub
 
@@ -1127,7 +1141,8 @@ Public Class SozlesmeListeForm
                 filtreler.Add($"AramaMetni LIKE '%{sbKelime.ToString()}%'")
             End If
 
-            ' Filtreyi uygula
+            ' Filtreyi uygula (değişmediyse bağlı liste yeniden kurulmaz, satır renkleri ve seçim korunur)
+            If dt.DefaultView.RowFilter = String.Join(" AND ", filtreler) Then Return
             If filtreler.Count > 0 Then
                 dt.DefaultView.RowFilter = String.Join(" AND ", filtreler)
             Else

@@ -157,7 +157,7 @@ Public Class SozlesmeOlusturForm
         Decimal.TryParse(txtKiraBedeli.Text.Replace(".", "").Replace(",", ".").Trim(), Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, aylikBedel)
         Dim toplamBedel As Decimal = aylikBedel * kiraSuresi ' Toplam Tutar kdvsiz
         Dim asimBedeli As Decimal = 13.6D ' Varsayilan
-        Decimal.TryParse(txtAsimBedeli.Text.Replace(".", "").Replace(",", ".").Trim(), Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, asimBedeli)
+        If Not Decimal.TryParse(txtAsimBedeli.Text.Replace(".", "").Replace(",", ".").Trim(), Globalization.NumberStyles.Any, Globalization.CultureInfo.InvariantCulture, asimBedeli) Then asimBedeli = 13.6D
 
         Dim sozNo As String = txtSozlesmeNo.Text.Trim()
         Dim sasiNo As String = txtSasiNo.Text.Trim()
@@ -232,11 +232,13 @@ Public Class SozlesmeOlusturForm
                         If onayForm.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK Then
                             Try
                                 Servisler.WordServisi.KiraSozlesmesiOlustur(sozlesmeId, True)
-                            Catch
+                            Catch ex As Exception
+                                MessageBox.Show("İmzalı Kira Sözleşmesi oluşturulamadı: " & ex.Message, "Belge Hatası", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             End Try
                             Try
                                 Servisler.WordServisi.CerceveSozlesmesiOlustur(sozlesmeId, True)
-                            Catch
+                            Catch ex As Exception
+                                MessageBox.Show("İmzalı Çerçeve Sözleşmesi oluşturulamadı: " & ex.Message, "Belge Hatası", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             End Try
                         End If
                     End Using
@@ -257,15 +259,18 @@ Public Class SozlesmeOlusturForm
                         ' 4) Manuel yöntemde de Word sablonlarini hemen uret
                         Try
                             Servisler.WordServisi.KiraSozlesmesiOlustur(sozlesmeId, True)
-                        Catch
+                        Catch ex As Exception
+                            MessageBox.Show("Kira Sözleşmesi oluşturulamadı: " & ex.Message, "Belge Hatası", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         End Try
                         Try
                             Servisler.WordServisi.CerceveSozlesmesiOlustur(sozlesmeId, True)
-                        Catch
+                        Catch ex As Exception
+                            MessageBox.Show("Çerçeve Sözleşmesi oluşturulamadı: " & ex.Message, "Belge Hatası", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         End Try
                         Try
                             Servisler.WordServisi.TeslimTutanagiOlustur(sozlesmeId, True)
-                        Catch
+                        Catch ex As Exception
+                            MessageBox.Show("Teslim Tutanağı oluşturulamadı: " & ex.Message, "Belge Hatası", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         End Try
                     Catch ex As Exception
                         MessageBox.Show("Durum güncellenirken hata: " & ex.Message)

@@ -881,7 +881,7 @@ Public Module VeritabaniModulu
                 If kiradaki Then
                     sql = "SELECT COUNT(*) FROM Araclar WHERE Id IN (SELECT AracId FROM Sozlesmeler WHERE Durum = 'Aktif')"
                 Else
-                    sql = "SELECT COUNT(*) FROM Araclar WHERE Id NOT IN (SELECT AracId FROM Sozlesmeler WHERE Durum = 'Aktif')"
+                    sql = "SELECT COUNT(*) FROM Araclar WHERE (Silindi=False OR Silindi IS NULL) AND Id NOT IN (SELECT AracId FROM Sozlesmeler WHERE Durum = 'Aktif')"
                 End If
                 Using cmd As New OleDbCommand(sql, conn)
                     conn.Open()

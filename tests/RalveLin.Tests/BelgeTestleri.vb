@@ -122,10 +122,11 @@ Public Class BelgeTestleri
                         End Function
             Assert.EndsWith("_KIRA_SOZLESMESI.pdf", tikla("1. Kira Sözleşmesini Aç"))
             Assert.EndsWith("_CERCEVE_SOZLESMESI.pdf", tikla("2. Operasyonel Çerçeve"))
-            Assert.Matches("_KIRA_SOZLESMESI\.pdf\s+2\. Çerçeve Sözleşmesi:\s+\S.*_CERCEVE_SOZLESMESI\.pdf$", tikla("Her İki Sözleşmeyi"))
+            ' Mono refuses to open or print a document file: the list says so and names the document.
+            Assert.Matches("^Belge Açılamadı\n.*açılamadı: \S.*\s+Belge:\s+\S.*_KIRA_SOZLESMESI\.pdf$", tikla("Her İki Sözleşmeyi"))
             Dim tutanak = tikla("Teslim ve Kontrol Tutanağını Aç").Split(ChrW(10)).Last()
             Assert.True(File.Exists(Path.ChangeExtension(tutanak, ".pdf")), tutanak)
-            Assert.EndsWith("varsayılan yazıcıya başarıyla gönderildi.", tikla("Sözleşmeleri Yazdır"))
+            Assert.StartsWith("Yazdırma Hatası", tikla("Sözleşmeleri Yazdır"))
 
             Onayla(id)
             MesajlariYakala(Sub() f.btnYenile.PerformClick())

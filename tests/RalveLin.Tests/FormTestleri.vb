@@ -108,8 +108,13 @@ Public Class FormTestleri
             For Each menu In {(ana.btnAraclar, GetType(AracForm)), (ana.btnMusteriler, GetType(MusteriForm)), (ana.btnSozlesmeler, GetType(SozlesmeListeForm)),
                               (ana.btnSozlesmeOlustur, GetType(SozlesmeOlusturForm)), (ana.btnAyarlar, GetType(AyarlarForm)), (ana.btnAnasayfa, GetType(OzetPaneliForm))}
                 menu.Item1.PerformClick()
-                Assert.IsType(menu.Item2, ana.pnlContent.Controls.OfType(Of Form)().Single())
+                Dim ekran = ana.pnlContent.Controls.OfType(Of Form)().Single()
+                Assert.IsType(menu.Item2, ekran)
                 Assert.Equal(Color.LightGreen, menu.Item1.ForeColor)
+                ' Hızlı arama kutusu Kaydet/Temizle düğmelerinin üstüne binmez.
+                Dim aracEkrani = TryCast(ekran, AracForm), musteriEkrani = TryCast(ekran, MusteriForm)
+                If aracEkrani IsNot Nothing Then Assert.InRange(aracEkrani.txtArama.Parent.Parent.Left, aracEkrani.btnKaydet.Right, Integer.MaxValue)
+                If musteriEkrani IsNot Nothing Then Assert.InRange(musteriEkrani.txtArama.Parent.Parent.Left, musteriEkrani.btnKaydet.Right, Integer.MaxValue)
             Next
             Dim ozet = ana.pnlContent.Controls.OfType(Of OzetPaneliForm)().Single()
             Assert.Equal(VeritabaniModulu.AracSayisiGetir(False).ToString(), ozet.lblBosArac.Text)
@@ -149,13 +154,18 @@ Public Class EkranTestleri
             Assert.StartsWith("Giriş Başarısız" & vbLf & "Kullanıcı adı veya şifre hatalı!", MesajlariYakala(Sub() giris.btnGiris.PerformClick()).Single())
             Assert.Equal(DialogResult.None, giris.DialogResult)
 
-            ' Kullanıcı yönetiminden dönünce ilk kullanıcı forma yeniden yazılır.
+            ' Kullanıcı yönetiminden dönünce ilk kullanıcının adı forma yeniden yazılır; şifreler
+            ' ne listede ne giriş kutusunda görünür.
             VeritabaniModulu.KullaniciGuncelle(1, "yonetici", "5678", "", "Yonetici")
+            Dim sifreSutunuGorunur As Boolean? = Nothing
             MesajlariYakala(Sub() giris.btnSifreIslem.PerformClick(), Sub(d)
-                                                                          Assert.IsType(Of KullaniciYonetimForm)(d)
+                                                                          sifreSutunuGorunur = DirectCast(d, KullaniciYonetimForm).dgvKullanicilar.Columns("Sifre").Visible
                                                                           d.Close()
                                                                       End Sub)
+            Assert.False(sifreSutunuGorunur)
             Assert.Equal("yonetici", giris.txtKullanici.Text)
+            Assert.Equal("", giris.txtSifre.Text)
+            giris.txtSifre.Text = "5678"
             Assert.Empty(MesajlariYakala(Sub() giris.btnGiris.PerformClick()))
             Assert.Equal(DialogResult.OK, giris.DialogResult)
         End Using
