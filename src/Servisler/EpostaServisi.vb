@@ -7,8 +7,9 @@ Public Class EpostaServisi
     ' SMTP Ayarları
     Private Shared ReadOnly SMTP_HOST As String = ConfigurationManager.AppSettings("SmtpHost")
     Private Shared ReadOnly SMTP_PORT As Integer = CInt(ConfigurationManager.AppSettings("SmtpPort"))
-    Private Const SMTP_USER As String = "webmaster1@ornekyazilim.example"
-    Private Const SMTP_PASS As String = "SMTP_PASSWORD"
+    Private Shared ReadOnly SMTP_USER As String = ConfigurationManager.AppSettings("SmtpKullanici")
+    Private Shared ReadOnly SMTP_PASS As String = ConfigurationManager.AppSettings("SmtpSifre")
+    Private Shared ReadOnly SMTP_SSL As Boolean = CBool(ConfigurationManager.AppSettings("SmtpSsl"))
     Private Const HEDEF_EMAIL As String = "destek@ornekyazilim.example"
 
     ''' <summary>
@@ -18,7 +19,7 @@ Public Class EpostaServisi
                                        email As String, konu As String, mesaj As String) As Boolean
         Try
             Using smtp As New SmtpClient(SMTP_HOST, SMTP_PORT)
-                smtp.EnableSsl = False
+                smtp.EnableSsl = SMTP_SSL
                 smtp.UseDefaultCredentials = False
                 smtp.Credentials = New NetworkCredential(SMTP_USER, SMTP_PASS)
                 smtp.DeliveryMethod = SmtpDeliveryMethod.Network
@@ -148,7 +149,7 @@ Public Class EpostaServisi
 
             ' 3. HTML E-posta Kurumsal Tasarımı Oluşturma
             Using smtp As New SmtpClient(SMTP_HOST, SMTP_PORT)
-                smtp.EnableSsl = False
+                smtp.EnableSsl = SMTP_SSL
                 smtp.UseDefaultCredentials = False
                 smtp.Credentials = New NetworkCredential(SMTP_USER, SMTP_PASS)
                 smtp.DeliveryMethod = SmtpDeliveryMethod.Network

@@ -126,6 +126,7 @@ Public Class KabisServisi
                 If responseObj IsNot Nothing Then
                     httpCodeStr = $" (HTTP {CInt(responseObj.StatusCode)} - {responseObj.StatusDescription})"
                 End If
+                wex.Response.Close()
             End If
 
             report.AppendLine($"   ⚠️ Sunucu Yanıtı / Durum: {wex.Message}{httpCodeStr}")

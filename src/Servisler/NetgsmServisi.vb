@@ -109,10 +109,10 @@ Public Class NetgsmServisi
             End If
 
             ' Plain-text fallback: for "00 250" the numeric second token gives "250 Kredi". A lone
-            ' "00" is not reported as credit.
+            ' code, such as "30" for a wrong account, is an error code and not credit.
             Dim parts = data.Split(" "c)
             If parts.Length > 1 AndAlso IsNumeric(parts(1)) Then Return parts(1) & " Kredi"
-            If parts.Length > 0 AndAlso IsNumeric(parts(0)) AndAlso parts(0) <> "00" Then Return parts(0) & " Kredi"
+            If parts.Length > 0 AndAlso IsNumeric(parts(0)) AndAlso parts(0) <> "00" Then Return "Sorgu Hatası"
 
             Return "Sorgu Hatası"
         Catch ex As Exception

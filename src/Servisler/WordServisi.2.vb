@@ -266,7 +266,7 @@ Partial Public Class WordServisi
                             ' The key goes through Regex.Escape because "$" and "{" are regex
                             ' metacharacters and an unescaped "$plaka$" would never match
                             ' literally. Matching ignores case, like the dictionary.
-                            t.Text = Regex.Replace(t.Text, Regex.Escape(eskiDeger), yeniDeger, RegexOptions.IgnoreCase)
+                            t.Text = Regex.Replace(t.Text, Regex.Escape(eskiDeger), yeniDeger.Replace("$", "$$"), RegexOptions.IgnoreCase)
                             replaced = True
                             ' Replace sonrası devam et — aynı paragrafta başka değişken de olabilir
                         End If
@@ -280,7 +280,7 @@ Partial Public Class WordServisi
                         ' the key was split across runs. The paragraph text is rebuilt into the
                         ' first Text and the others are emptied, so the paragraph takes the first
                         ' run's formatting.
-                        Dim newText As String = Regex.Replace(fullText, Regex.Escape(eskiDeger), yeniDeger, RegexOptions.IgnoreCase)
+                        Dim newText As String = Regex.Replace(fullText, Regex.Escape(eskiDeger), yeniDeger.Replace("$", "$$"), RegexOptions.IgnoreCase)
 
                         ' İlk Text elemanına yeni metni ata, geri kalanları temizle
                         Dim allTexts = para.Descendants(Of Text)().ToList()
@@ -334,12 +334,12 @@ Partial Public Class WordServisi
                         If t.Text.IndexOf("AHMET KAYA", StringComparison.OrdinalIgnoreCase) >= 0 Then
                             ' The sample titles contain no regex metacharacters, so using them
                             ' unescaped still matches literally.
-                            t.Text = Regex.Replace(t.Text, "AHMET KAYA", kiralayanUnvan, RegexOptions.IgnoreCase)
+                            t.Text = Regex.Replace(t.Text, "AHMET KAYA", kiralayanUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                             replaced = True
                         End If
                         ' Kiracı firma adını değiştir
                         If t.Text.IndexOf("DENIZ MATBAA", StringComparison.OrdinalIgnoreCase) >= 0 Then
-                            t.Text = Regex.Replace(t.Text, "DENIZ MATBAA", kiraciUnvan, RegexOptions.IgnoreCase)
+                            t.Text = Regex.Replace(t.Text, "DENIZ MATBAA", kiraciUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                             replaced = True
                         End If
                     Next
@@ -349,8 +349,8 @@ Partial Public Class WordServisi
                         ' This follows the same split-run fallback as SozlukleDoldur. Both titles
                         ' are replaced in the joined text, which then moves into the first Text.
                         Dim fullText As String = paraText
-                        Dim newText As String = Regex.Replace(fullText, "AHMET KAYA", kiralayanUnvan, RegexOptions.IgnoreCase)
-                        newText = Regex.Replace(newText, "DENIZ MATBAA", kiraciUnvan, RegexOptions.IgnoreCase)
+                        Dim newText As String = Regex.Replace(fullText, "AHMET KAYA", kiralayanUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
+                        newText = Regex.Replace(newText, "DENIZ MATBAA", kiraciUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                         allTexts(0).Text = newText
                         For i = 1 To allTexts.Count - 1
                             allTexts(i).Text = ""
@@ -397,20 +397,20 @@ Partial Public Class WordServisi
                     For Each t As Text In allTexts
                         ' Kiralayan firma adını değiştir
                         If t.Text.IndexOf("AHMET KAYA", StringComparison.OrdinalIgnoreCase) >= 0 Then
-                            t.Text = Regex.Replace(t.Text, "AHMET KAYA", kiralayanUnvan, RegexOptions.IgnoreCase)
+                            t.Text = Regex.Replace(t.Text, "AHMET KAYA", kiralayanUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                             replaced = True
                         End If
                         ' Kiracı firma adını değiştir
                         If t.Text.IndexOf("DENIZ MATBAA", StringComparison.OrdinalIgnoreCase) >= 0 Then
-                            t.Text = Regex.Replace(t.Text, "DENIZ MATBAA", kiraciUnvan, RegexOptions.IgnoreCase)
+                            t.Text = Regex.Replace(t.Text, "DENIZ MATBAA", kiraciUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                             replaced = True
                         End If
                     Next
 
                     If Not replaced AndAlso allTexts.Count > 0 Then
                         Dim fullText As String = paraText
-                        Dim newText As String = Regex.Replace(fullText, "AHMET KAYA", kiralayanUnvan, RegexOptions.IgnoreCase)
-                        newText = Regex.Replace(newText, "DENIZ MATBAA", kiraciUnvan, RegexOptions.IgnoreCase)
+                        Dim newText As String = Regex.Replace(fullText, "AHMET KAYA", kiralayanUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
+                        newText = Regex.Replace(newText, "DENIZ MATBAA", kiraciUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                         allTexts(0).Text = newText
                         For i = 1 To allTexts.Count - 1
                             allTexts(i).Text = ""
@@ -433,20 +433,21 @@ Partial Public Class WordServisi
             Dim sablonlarKlasoru As String = Path.Combine(uygulamaYolu, "Sablonlar")
             Dim desktopKlasoru As String = Environment.GetFolderPath(Environment.SpecialFolder.Desktop)
 
-            ' 1. TÜM .bak dosyalarını sil (şablonlar, uygulama klasörü ve masaüstü)
+            ' 1. Şablonların .bak yedeklerini sil (şablonlar, uygulama klasörü ve masaüstü); başka
+            ' programların .bak dosyalarına dokunulmaz
             Dim searchPaths As String() = {sablonlarKlasoru, uygulamaYolu, desktopKlasoru}
             For Each searchPath In searchPaths
                 If Directory.Exists(searchPath) Then
                     ' The search is not recursive, and each file that cannot be deleted is skipped
                     ' on its own.
-                    For Each bakFile In Directory.GetFiles(searchPath, "*.bak")
+                    For Each bakFile In Directory.GetFiles(searchPath, "K" & "İRA SÖZLEŞMESİ.docx.bak")
                         Try
                             File.Delete(bakFile)
                         Catch
                         End Try
                     Next
-                    ' Ayrıca *.docx.bak pattern'i de dene
-                    For Each bakFile In Directory.GetFiles(searchPath, "*.docx.bak")
+                    ' Çerçeve sözleşmesi şablonunun yedeği
+                    For Each bakFile In Directory.GetFiles(searchPath, "OPERASYONEL ARAÇ KİRALAMA ÇERÇEVE SÖZLEŞMESİ.docx.bak")
                         Try
                             File.Delete(bakFile)
                         Catch

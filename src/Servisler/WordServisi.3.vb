@@ -25,7 +25,6 @@ Partial Public Class WordServisi
             ' which is why only the last two carry the UI suffix.
             Dim pageMargin As New PageMargin() With {.Top = 720, .Bottom = 720, .Left = 720UI, .Right = 720UI}
             sectProps.Append(pageMargin)
-            body.AppendChild(sectProps)
 
             ' The Turkish culture is used only for the "N0" mileage strings. It groups thousands
             ' with a dot, so 123456 prints as "123.456".
@@ -85,17 +84,17 @@ Partial Public Class WordServisi
             ' --- BELGE BAŞLIĞI VE BİLGİ ÇUBUĞU ---
 
             ' Firma Ismi (Mavi)
-            Dim pHeader As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New Justification With {.Val = JustificationValues.Center}, New SpacingBetweenLines With {.Before = "0", .After = "40"}),
-                New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Bold(), New FontSize With {.Val = "28"}, New Color With {.Val = "1A5276"}), New Text("DRATEZO ARAÇ KİRALAMA VE YÖNETİMİ"))))
+            Dim pHeader As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "0", .After = "40"}, New Justification With {.Val = JustificationValues.Center}),
+                New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Bold(), New Color With {.Val = "1A5276"}, New FontSize With {.Val = "28"}), New Text("DRATEZO ARAÇ KİRALAMA VE YÖNETİMİ"))))
 
             ' Tutanak Başlığı ve Check-List Birleşik Vurgu
-            Dim pTarih As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New Justification With {.Val = JustificationValues.Center}, New SpacingBetweenLines With {.Before = "0", .After = "120"}),
-                New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Bold(), New FontSize With {.Val = "22"}, New Color With {.Val = "2C3E50"}), New Text("ARAÇ TESLİM ETME VE TESLİM ALMA KONTROL PROTOKOLÜ (CHECK-LIST)"))))
+            Dim pTarih As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "0", .After = "120"}, New Justification With {.Val = JustificationValues.Center}),
+                New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Bold(), New Color With {.Val = "2C3E50"}, New FontSize With {.Val = "22"}), New Text("ARAÇ TESLİM ETME VE TESLİM ALMA KONTROL PROTOKOLÜ (CHECK-LIST)"))))
 
             ' Spacing values are in twentieths of a point, so After = "80" is 4 pt. The font size
             ' is in half points, so "18" is 9 pt. A null Durum interpolates as empty text.
-            Dim pInfo As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New Justification With {.Val = JustificationValues.Both}, New SpacingBetweenLines With {.Before = "0", .After = "80"}),
-                   New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Bold(), New FontSize With {.Val = "18"}, New Color With {.Val = "34495E"}), New Text($"Sözleşme No: {sozlesmeNo}               Tutanak Tarihi: {DateTime.Now:dd.MM.yyyy HH:mm}               Durum: {row("Durum")}"))))
+            Dim pInfo As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "0", .After = "80"}, New Justification With {.Val = JustificationValues.Both}),
+                   New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Bold(), New Color With {.Val = "34495E"}, New FontSize With {.Val = "18"}), New Text($"Sözleşme No: {sozlesmeNo}               Tutanak Tarihi: {DateTime.Now:dd.MM.yyyy HH:mm}               Durum: {row("Durum")}"))))
 
             ' --- TABLO 1: TARAFLAR ---
             Dim t1 As Table = KenarlikliTabloOlustur(9600)
@@ -251,8 +250,8 @@ Partial Public Class WordServisi
             body.AppendChild(t4)
 
             ' --- YASAL BİLGİLENDİRME MADDESİ ---
-            Dim pLegal As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New Justification With {.Val = JustificationValues.Both}, New SpacingBetweenLines With {.Before = "80", .After = "80"}),
-                  New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New FontSize With {.Val = "16"}, New Color With {.Val = "5D6D7E"}),
+            Dim pLegal As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "80", .After = "80"}, New Justification With {.Val = JustificationValues.Both}),
+                  New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Color With {.Val = "5D6D7E"}, New FontSize With {.Val = "16"}),
                   New Text("Yukarıda plakası ve teknik özellikleri belirtilen araç, kontrol listesinde yer alan evrak, avadanlık ve donanımları tam, belirtilen kilometre ve yakıt seviyesinde ayıpsız ve eksiksiz olarak teslim edilmiş / teslim alınmıştır. Muayene (vize) takibi kiracıya aittir."))))
 
             ' --- TABLO 5: TARAF İMZA VE MÜHÜR TABLOSU ---
@@ -272,6 +271,8 @@ Partial Public Class WordServisi
             trI2.Append(HucreOlustur(imzaMus, False, "FFFFFF", 4800, JustificationValues.Center, 17, "000000"))
             t5.Append(trI2)
             body.AppendChild(t5)
+            ' The section properties (page margins) must be the body's last child.
+            body.AppendChild(sectProps)
 
             ' Save writes the document part before the Using block closes the package.
             mainPart.Document.Save()

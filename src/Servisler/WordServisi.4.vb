@@ -24,8 +24,8 @@ Partial Public Class WordServisi
             New TableJustification() With {.Val = TableRowAlignmentValues.Center},
             New TableBorders(
                 New TopBorder() With {.Val = BorderValues.Single, .Size = 4UI, .Color = "BDC3C7"},
-                New BottomBorder() With {.Val = BorderValues.Single, .Size = 4UI, .Color = "BDC3C7"},
                 New LeftBorder() With {.Val = BorderValues.Single, .Size = 4UI, .Color = "BDC3C7"},
+                New BottomBorder() With {.Val = BorderValues.Single, .Size = 4UI, .Color = "BDC3C7"},
                 New RightBorder() With {.Val = BorderValues.Single, .Size = 4UI, .Color = "BDC3C7"},
                 New InsideHorizontalBorder() With {.Val = BorderValues.Single, .Size = 4UI, .Color = "E0E0E0"},
                 New InsideVerticalBorder() With {.Val = BorderValues.Single, .Size = 4UI, .Color = "E0E0E0"}
@@ -73,8 +73,8 @@ Partial Public Class WordServisi
         ' Hücre margin
         cellProp.AppendChild(New TableCellMargin(
             New TopMargin() With {.Width = "80", .Type = TableWidthUnitValues.Dxa},
-            New BottomMargin() With {.Width = "80", .Type = TableWidthUnitValues.Dxa},
             New LeftMargin() With {.Width = "120", .Type = TableWidthUnitValues.Dxa},
+            New BottomMargin() With {.Width = "80", .Type = TableWidthUnitValues.Dxa},
             New RightMargin() With {.Width = "120", .Type = TableWidthUnitValues.Dxa}
         ))
 
@@ -84,8 +84,8 @@ Partial Public Class WordServisi
 
         Dim para As New Paragraph()
         Dim paraProp As New ParagraphProperties()
-        ' The paragraph properties go in before any run so they stay the first child.
-        paraProp.AppendChild(New Justification() With {.Val = hizalamaDegeri})
+        ' The paragraph properties go in before any run so they stay the first child. Line
+        ' spacing comes before justification, in the order Word requires.
         ' Satır aralığı: Auto — birleştirilen hücrelerde "Aracımız..." gibi uzun metin
         ' sarmalanınca satırlar arasında ekstra boşluk oluşmasın
         paraProp.AppendChild(New SpacingBetweenLines() With {
@@ -94,6 +94,7 @@ Partial Public Class WordServisi
             .Line = "240",
             .LineRule = LineSpacingRuleValues.Auto
         })
+        paraProp.AppendChild(New Justification() With {.Val = hizalamaDegeri})
         para.AppendChild(paraProp)
 
         ' \n varsa Break ile ayır
@@ -110,12 +111,13 @@ Partial Public Class WordServisi
                 .HighAnsi = "Segoe UI",
                 .ComplexScript = "Segoe UI"
             })
-            ' The font size is in half-points, so the default of 18 prints at 9 pt.
-            runProp.AppendChild(New FontSize() With {.Val = yaziBoyutu.ToString()})
-            runProp.AppendChild(New Color() With {.Val = yaziRengi})
+            ' Fonts, bold, colour and size go in the order Word requires.
             If kalin Then
                 runProp.AppendChild(New Bold())
             End If
+            runProp.AppendChild(New Color() With {.Val = yaziRengi})
+            ' The font size is in half-points, so the default of 18 prints at 9 pt.
+            runProp.AppendChild(New FontSize() With {.Val = yaziBoyutu.ToString()})
             run.AppendChild(runProp)
             run.AppendChild(New Text(satir))
             para.AppendChild(run)

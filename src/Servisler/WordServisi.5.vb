@@ -49,8 +49,8 @@ Partial Public Class WordServisi
         ' Spacing is in twentieths of a point, so 100 is 5pt. A line value of 240 with Auto is
         ' single spacing.
         Dim pPr1 As New ParagraphProperties(
-            New Justification() With {.Val = JustificationValues.Center},
-            New SpacingBetweenLines() With {.Before = "100", .After = "100", .Line = "240", .LineRule = LineSpacingRuleValues.Auto}
+            New SpacingBetweenLines() With {.Before = "100", .After = "100", .Line = "240", .LineRule = LineSpacingRuleValues.Auto},
+            New Justification() With {.Val = JustificationValues.Center}
         )
         p1.AppendChild(pPr1)
 
@@ -81,8 +81,8 @@ Partial Public Class WordServisi
 
         Dim p2 As New Paragraph()
         Dim pPr2 As New ParagraphProperties(
-            New Justification() With {.Val = JustificationValues.Center},
-            New SpacingBetweenLines() With {.Before = "100", .After = "100", .Line = "240", .LineRule = LineSpacingRuleValues.Auto}
+            New SpacingBetweenLines() With {.Before = "100", .After = "100", .Line = "240", .LineRule = LineSpacingRuleValues.Auto},
+            New Justification() With {.Val = JustificationValues.Center}
         )
         p2.AppendChild(pPr2)
 

@@ -85,6 +85,7 @@ Partial Public Class WordServisi
             ' non-digit text is replaced, first from the SMS log and then by the computed
             ' fallback.
             If String.IsNullOrEmpty(yetkiliOnayKod) OrElse yetkiliOnayKod = "ONAYLANDI" OrElse Not Regex.IsMatch(yetkiliOnayKod, "^\d+$") Then
+                Dim smsLogOkundu As Boolean = False
                 Try
                     Using tmpC As New OleDbConnection(VeritabaniModulu.BaglantiDizisi)
                         tmpC.Open()
@@ -103,6 +104,7 @@ Partial Public Class WordServisi
                             End If
                         End Using
                     End Using
+                    smsLogOkundu = True
                 Catch
                 End Try
                 If String.IsNullOrEmpty(yetkiliOnayKod) OrElse yetkiliOnayKod = "ONAYLANDI" OrElse Not Regex.IsMatch(yetkiliOnayKod, "^\d+$") Then
@@ -112,8 +114,10 @@ Partial Public Class WordServisi
                     yetkiliOnayKod = (System.Math.Abs((sozlesmeId * 7919 + 482910) Mod 900000) + 100000).ToString()
                 End If
                 ' The code is written back even when it came from the SMS log, so later runs find
-                ' a valid stored code and skip this whole block.
+                ' a valid stored code and skip this whole block. When the SMS log could not be
+                ' read, nothing is written, so a later run looks the real code up again.
                 Try
+                    If Not smsLogOkundu Then Exit Try
                     Using updC As New OleDbConnection(VeritabaniModulu.BaglantiDizisi)
                         updC.Open()
                         ' OLE DB parameters are positional, so the value must be added before the
@@ -181,12 +185,11 @@ Partial Public Class WordServisi
                         Dim kefilSatir As TableCell = Nothing
                         For Each cell As TableCell In body.Descendants(Of TableCell)()
                             Dim cellText = cell.InnerText
-                            ' The first matching cell in document order wins. If FirmaAdi is
-                            ' empty, IndexOf with an empty string returns 0, so the very first
-                            ' cell matches.
+                            ' The first matching cell in document order wins. An empty FirmaAdi
+                            ' is not searched for, since it would match every cell.
                             If cellText.IndexOf("MEHMET KAYA", StringComparison.OrdinalIgnoreCase) >= 0 OrElse
                                cellText.IndexOf("kiralayan", StringComparison.OrdinalIgnoreCase) >= 0 OrElse
-                               cellText.IndexOf(firmaAdiTam, StringComparison.OrdinalIgnoreCase) >= 0 Then
+                               (firmaAdiTam <> "" AndAlso cellText.IndexOf(firmaAdiTam, StringComparison.OrdinalIgnoreCase) >= 0) Then
                                 kefilSatir = cell : Exit For
                             End If
                         Next
@@ -277,9 +280,9 @@ Partial Public Class WordServisi
                                     Catch
                                     End Try
                                 Next
-                                ' Every footer paragraph containing "[" is removed, whatever its
-                                ' origin.
-                                Dim altNots = footer.Descendants(Of Paragraph)().Where(Function(p) p.InnerText.Contains("[")).ToList()
+                                ' Earlier signature lines are removed; the bracketed header that the
+                                ' new line goes under stays.
+                                Dim altNots = footer.Descendants(Of Paragraph)().Where(Function(p) p.InnerText.Contains("[✓ Kiralayan E-İmza:")).ToList()
                                 For Each an In altNots
                                     Try
                                         an.Remove()

@@ -1,6 +1,7 @@
 ' Stand-in for the Netgsm SMS service: /sms/send/get (multipart form: usercode, password, gsmno,
 ' message, msgheader) checks the account, takes one credit, records the SMS in sms.log and answers
-' "00 <id>"; /balance/list/xml answers the remaining credit inside <balance>.
+' "00 <id>"; /balance/list/xml answers the remaining credit inside <balance>. A wrong account gets
+' the bare error code "30" from both.
 Module Netgsm
     Public Kredi As Integer
     Private _sonId As Long = Date.Now.Ticks \ 10000000
@@ -33,7 +34,7 @@ Module Netgsm
         Dim xml = Encoding.GetEncoding("iso-8859-9").GetString(govde)
         Dim oku = Function(ad As String) WebUtility.HtmlDecode(Regex.Match(xml, $"<{ad}>(.*?)</{ad}>").Groups(1).Value)
         If Not HesapDogruMu(oku("usercode"), oku("password")) Then
-            Return "<?xml version=""1.0""?><main><code>30</code><error>Geçersiz kullanıcı adı veya şifre</error></main>"
+            Return "30" ' geçersiz kullanıcı adı / şifre
         End If
         Return $"<?xml version=""1.0""?><main><balance>{Kredi} adet</balance></main>"
     End Function

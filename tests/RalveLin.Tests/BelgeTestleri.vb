@@ -101,13 +101,34 @@ Public Class BelgeTestleri
                           "KİRALAYAN YETKİLİ ONAYITel: 0500 *** ** 33SMS Kod: 333333 | 15.12.2026 10:20Elektronik Olarak Onaylanmıştır.KİRACI İMZA KAŞETel: 0532 *** ** 67SMS Kod: 222222 | 15.12.2026 10:30Elektronik Olarak Onaylanmıştır.",
                           "KİRACI: Deneme Lojistik A.Ş.",
                           "[KİRACI İMZA KAŞE: 0532 *** ** 67 | SMS Kod: 222222 | 15.12.2026 10:30 tarihinde elektronik olarak onaylanmıştır.]", ""}, satirlar)
-            Assert.Equal("[✓ Kiralayan E-İmza: 0500 *** ** 33 | Kod: 333333]          [✓ Kiracı E-İmza: 0532 *** ** 67 | Kod: 222222]",
+            Assert.Equal("[E-İMZA][✓ Kiralayan E-İmza: 0500 *** ** 33 | Kod: 333333]          [✓ Kiracı E-İmza: 0532 *** ** 67 | Kod: 222222]",
                          doc.MainDocumentPart.FooterParts.Single().Footer.InnerText)
         End Using
         For Each yol In yollar
             Dim arsiv = VeritabaniModulu.SozlesmeArsivPdfGetir(id, If(yol Is yollar(0), "KIRA_SOZLESMESI", "CERCEVE_SOZLESMESI"))
             Assert.Equal(File.ReadAllBytes(Path.ChangeExtension(yol, ".pdf")), File.ReadAllBytes(arsiv))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub TeslimTutanagiVeImzaTablolariSemaSirasindaYazilir()
+        Dim id = OrnekSozlesme()
+        Dim yollar = WordServisi.HerIkiSozlesmeyiOlustur(id)
+        Onayla(id)
+        yollar.Add(WordServisi.TeslimTutanagiOlustur(id, False))
+        ' The program writes the whole handover document, and the signature tables in the contracts.
+        Dim yazilan = Function(yol As String, e As DocumentFormat.OpenXml.OpenXmlElement) yol = yollar(2) OrElse
+                          e.Ancestors(Of Table)().Any(Function(t) t.InnerText.StartsWith("KİRALAYAN YETKİLİ ONAYI"))
+        Dim dogrulayici As New DocumentFormat.OpenXml.Validation.OpenXmlValidator()
+        Dim hatalar As New List(Of String)
+        For Each yol In yollar
+            Using doc = WordprocessingDocument.Open(yol, False)
+                hatalar.AddRange(dogrulayici.Validate(doc).Where(Function(h) yazilan(yol, h.Node) AndAlso
+                    {GetType(Body), GetType(ParagraphProperties), GetType(RunProperties), GetType(TableBorders), GetType(TableCellMargin)}.Contains(h.Node.GetType())).
+                    Select(Function(h) $"{Path.GetFileName(yol)} {h.Path.XPath}: {h.Description}"))
+            End Using
+        Next
+        Assert.Empty(hatalar)
     End Sub
 
     <Fact>
@@ -148,7 +169,7 @@ Public Class BelgeTestleri
     End Sub
 
     <Fact>
-    Public Sub BaslangictaYedeklerSilinirMasaustundekiEskiSablonYenilenir()
+    Public Sub BaslangictaSablonYedekleriSilinirBaskaBakKalirMasaustundekiEskiSablonYenilenir()
         Dim masaustu = Path.Combine(Path.GetTempPath(), "ralvelin_masaustu")
         Directory.CreateDirectory(masaustu)
         Environment.SetEnvironmentVariable("XDG_DESKTOP_DIR", masaustu)
@@ -158,8 +179,10 @@ Public Class BelgeTestleri
                         End Using
                     End Sub
         Try
-            Dim yedekler = {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sablonlar", "eski.docx.bak"), Path.Combine(masaustu, "eski.bak")}
-            For Each yedek In yedekler
+            Dim yedekler = {Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Sablonlar", "KİRA SÖZLEŞMESİ.docx.bak"), Path.Combine(masaustu, "OPERASYONEL ARAÇ KİRALAMA ÇERÇEVE SÖZLEŞMESİ.docx.bak")}
+            ' Kullanıcının başka bir programdan kalan yedeği.
+            Dim baskaYedek = Path.Combine(masaustu, "eski.bak")
+            For Each yedek In yedekler.Append(baskaYedek)
                 File.WriteAllText(yedek, "")
             Next
             Dim kira = Path.Combine(masaustu, "KİRA SÖZLEŞMESİ.docx"), cerceve = Path.Combine(masaustu, "OPERASYONEL ARAÇ KİRALAMA ÇERÇEVE SÖZLEŞMESİ.docx")
@@ -167,6 +190,7 @@ Public Class BelgeTestleri
             belge(cerceve, "KİRALAYAN: Yıldız Filo")
             WordServisi.EskiSablonlariTemizleVeGuncelle()
             Assert.DoesNotContain(yedekler, AddressOf File.Exists)
+            Assert.True(File.Exists(baskaYedek))
             Assert.StartsWith("KİRA SÖZLEŞMESİ (EK-1 PROTOKOL)Sözleşme No: $sozlesmeno$", Metin(kira))
             Assert.Equal("KİRALAYAN: Yıldız Filo", Metin(cerceve))
         Finally

@@ -3,7 +3,7 @@ Imports System.Text.RegularExpressions
 <Collection("DisServisler")>
 Public Class NetgsmTestleri
     <Fact>
-    Public Sub OzetPaneliHesapYokkenKullaniciEksikHesapKaydedilinceNetgsmKredisiniGosterir()
+    Public Sub OzetPaneliHesapYokkenKullaniciEksikHesapKaydedilinceNetgsmKredisiniYanlisHesaptaSorguHatasiniGosterir()
         YeniVeritabani()
         Using ozet As New OzetPaneliForm()
             ozet.Show()
@@ -21,6 +21,12 @@ Public Class NetgsmTestleri
             Bekle(Function() ozet.lblSms.Text <> "Sorgulanıyor...")
             Dim gonderilen = SmsKayitlari().Where(Function(k) k.Contains("Cevap: 00 ")).Count()
             Assert.Equal($"{100 - gonderilen} Kredi", ozet.lblSms.Text)
+
+            ' Yanlış hesaba Netgsm yalnız hata kodunu döner; kod kredi diye gösterilmez.
+            HesaplariKaydet(netgsmSifre:="YANLIS")
+            ozet.btnYenile.PerformClick()
+            Bekle(Function() ozet.lblSms.Text <> "Sorgulanıyor...")
+            Assert.Equal("Sorgu Hatası", ozet.lblSms.Text)
         End Using
     End Sub
 
