@@ -139,12 +139,12 @@ Public Module VeritabaniModulu
         ' Kodun okuyup yazdığı sonradan eklenen kolonlar ve sözleşmede kullanılan araç/müşterinin silinmesini engelleyen ilişkiler (zaten varsa hata yoksayılır)
         Using conn As New OleDbConnection(BaglantiDizisi)
             conn.Open()
-            For Each kolon In {"Kullanicilar ADD COLUMN AdSoyad VARCHAR(150)", "Kullanicilar ADD COLUMN Yetki VARCHAR(50)", "Kullanicilar ADD COLUMN Aktif BIT", "Kullanicilar ADD COLUMN KayitTarihi DATETIME",
+            For Each degisiklik In {"Kullanicilar ADD COLUMN AdSoyad VARCHAR(150)", "Kullanicilar ADD COLUMN Yetki VARCHAR(50)", "Kullanicilar ADD COLUMN Aktif BIT", "Kullanicilar ADD COLUMN KayitTarihi DATETIME",
                                "Sozlesmeler ADD COLUMN TeslimYakit VARCHAR(100)", "Sozlesmeler ADD COLUMN VizeTarihi DATETIME", "Sozlesmeler ADD COLUMN IadeYakit VARCHAR(100)",
                                "Sozlesmeler ADD COLUMN EYetkiliOnayDurumu VARCHAR(50)", "Sozlesmeler ADD COLUMN EYetkiliOnayKodu VARCHAR(10)", "Sozlesmeler ADD COLUMN EYetkiliOnayTarihi DATETIME",
                                "Sozlesmeler ADD COLUMN EYetkiliOnayTelefon VARCHAR(50)", "SozlesmeArsiv ADD COLUMN OnayTarihi DATETIME",
                                "Sozlesmeler ADD CONSTRAINT FK_SozlesmeArac FOREIGN KEY (AracId) REFERENCES Araclar (Id)", "Sozlesmeler ADD CONSTRAINT FK_SozlesmeMusteri FOREIGN KEY (MusteriId) REFERENCES Musteriler (Id)"}
-                ExecuteIgnoreError(conn, "ALTER TABLE " & kolon)
+                ExecuteIgnoreError(conn, "ALTER TABLE " & degisiklik)
             Next
         End Using
     End Sub
