@@ -201,8 +201,8 @@ Namespace Krypton.Toolkit
         Protected Overrides Sub OnPaintBackground(e As PaintEventArgs)
             Dim c1 = StateCommon.Color1, c2 = StateCommon.Color2
             If c1 <> Color.Empty AndAlso c2 <> Color.Empty AndAlso c1 <> c2 AndAlso ClientRectangle.Width > 0 AndAlso ClientRectangle.Height > 0 Then
-                Using fırça As New LinearGradientBrush(ClientRectangle, c1, c2, LinearGradientMode.Vertical)
-                    e.Graphics.FillRectangle(fırça, ClientRectangle)
+                Using firca As New LinearGradientBrush(ClientRectangle, c1, c2, LinearGradientMode.Vertical)
+                    e.Graphics.FillRectangle(firca, ClientRectangle)
                 End Using
             Else
                 MyBase.OnPaintBackground(e)
