@@ -9,15 +9,15 @@ Partial Public Class WordServisi
     ' ===================================================================
 
     ' ===================================================================
-    '           TEMÄ°ZLEME FONKSÄ°YONLARI (Klasor Ismi için)
+    '           TEMİZLEME FONKSİYONLARI (Klasor Ismi için)
     ' ===================================================================
     Private Shared Function TemizAd(ByVal metin As String) As String
-        ' KullandÄ±ÄŸÄ±n geniÅŸ kapsamlÄ± temizlik fonksiyonu
+        ' Kullandığın geniş kapsamlı temizlik fonksiyonu
         Dim temiz = metin.Replace("/", "_").Replace("\", "_").Replace(":", "_").
                           Replace("*", "_").Replace("?", "_").Replace("""", "_").
                           Replace("<", "_").Replace(">", "_").Replace("|", "_").Trim()
 
-        ' Ã‡ift alt tireleri tek yap (Ã–rn: ARAC___OSMAN -> ARAC_OSMAN)
+        ' Çift alt tireleri tek yap (Örn: ARAC___OSMAN -> ARAC_OSMAN)
         While temiz.Contains("__")
             ' A loop is needed because a single Replace turns "___" into "__". For example, "A/:B"
             ' becomes "A__B" and then "A_B".
@@ -35,10 +35,10 @@ Partial Public Class WordServisi
     End Function
 
     ' ===================================================================
-    '           DÃœZELTÄ°LMÄ°Åž GÃœVENLÄ° YOL YÃ–NETÄ°CÄ°SÄ°
+    '           DÜZELTİLMİŞ GÜVENLİ YOL YÖNETİCİSİ
     ' ===================================================================
     Public Shared Function SozlesmeKokKlasoruGetir() As String
-        ' SeÃ§enek 1: Ã‡alÄ±ÅŸtÄ±ÄŸÄ±n EXE'nin yanÄ±ndaki klasÃ¶r
+        ' Seçenek 1: Çalıştığın EXE'nin yanındaki klasör
         Try
             ' The roots are tried in order: beside the EXE, then D:\, then Documents, then Temp.
             ' The next one is tried only when creating the previous one throws.
@@ -46,7 +46,7 @@ Partial Public Class WordServisi
             If Not Directory.Exists(localPath) Then Directory.CreateDirectory(localPath)
             Return localPath
         Catch
-            ' Local Ã§alÄ±ÅŸmazsa D:\ dene
+            ' Local çalışmazsa D:\ dene
             Try
                 ' When D:\ is absent, the code goes on to Documents without an error.
                 If Directory.Exists("D:\") Then
@@ -177,7 +177,7 @@ Partial Public Class WordServisi
     End Function
 
     ' ===================================================================
-    '           1. KÄ°RA SÃ–ZLEÅžMESÄ° (PROTOKOL - EK-1)
+    '           1. KİRA SÖZLEŞMESİ (PROTOKOL - EK-1)
     ' ===================================================================
     Public Shared Function KiraSozlesmesiOlustur(ByVal sozlesmeId As Integer, Optional ByVal dosyayiAc As Boolean = True) As String
         Dim row As DataRow = VeritabaniModulu.SozlesmeDetayGetir(sozlesmeId)
@@ -259,7 +259,7 @@ Partial Public Class WordServisi
     End Function
 
     ' ===================================================================
-    '           2. Ã‡ERÃ‡EVE SÃ–ZLEÅžMESÄ°
+    '           2. ÇERÇEVE SÖZLEŞMESİ
     ' ===================================================================
     Public Shared Function CerceveSozlesmesiOlustur(ByVal sozlesmeId As Integer, Optional ByVal dosyayiAc As Boolean = True) As String
         Dim row As DataRow = VeritabaniModulu.SozlesmeDetayGetir(sozlesmeId)
