@@ -94,13 +94,13 @@ Partial Public Class WordServisi
         Catch : End Try
 
         ' Yoksa yeni kokten olustur
-        Dim koksPath = Path.Combine(SozlesmeKokKlasoruGetir(), klasorAdi)
+        Dim klasorPath = Path.Combine(SozlesmeKokKlasoruGetir(), klasorAdi)
         Try
-            If Not Directory.Exists(koksPath) Then Directory.CreateDirectory(koksPath)
+            If Not Directory.Exists(klasorPath) Then Directory.CreateDirectory(klasorPath)
         Catch : End Try
 
         ' This path may not exist if creation failed above.
-        Return koksPath
+        Return klasorPath
     End Function
 
     Private Shared Function SablonDosyasiBul(ByVal arananDesen As String, ByVal varsayilanDosyaAdi As String) As String
@@ -194,9 +194,6 @@ Partial Public Class WordServisi
         Dim tamYol = Path.Combine(klasorYolu, dosyaAdi)
         Dim pdfYolu = Path.ChangeExtension(tamYol, ".pdf")
 
-        ' Statü kontrolü (Zarfa göre açılıyor ama koruyoruz)
-        Dim durum = If(row.Table.Columns.Contains("Durum") AndAlso Not IsDBNull(row("Durum")), row("Durum").ToString(), "")
-
         Dim eOnayDurum = If(row.Table.Columns.Contains("EOnayDurumu") AndAlso Not IsDBNull(row("EOnayDurumu")), row("EOnayDurumu").ToString(), "")
         ' Only an approved contract takes its PDF from the archive. If the archive path is empty
         ' or the file is gone, it falls through to the local files below.
@@ -274,8 +271,6 @@ Partial Public Class WordServisi
         Dim tamYol = Path.Combine(klasorYolu, dosyaAdi)
         Dim pdfYolu = Path.ChangeExtension(tamYol, ".pdf")
 
-        Dim durum = If(row.Table.Columns.Contains("Durum") AndAlso Not IsDBNull(row("Durum")), row("Durum").ToString(), "")
-
         Dim eOnayDurum = If(row.Table.Columns.Contains("EOnayDurumu") AndAlso Not IsDBNull(row("EOnayDurumu")), row("EOnayDurumu").ToString(), "")
         If eOnayDurum = "Onaylandi" Then
             Dim arsivPdfYolu = VeritabaniModulu.SozlesmeArsivPdfGetir(sozlesmeId, "CERCEVE_SOZLESMESI")
@@ -331,10 +326,8 @@ Partial Public Class WordServisi
         Dim liste As New List(Of String)
         ' Both calls open their files. The list order is fixed: index 0 is the rental contract and
         ' index 1 is the framework contract.
-        Dim yol1 = KiraSozlesmesiOlustur(sozlesmeId, True)
-        Dim yol2 = CerceveSozlesmesiOlustur(sozlesmeId, True)
-        liste.Add(yol1)
-        liste.Add(yol2)
+        liste.Add(KiraSozlesmesiOlustur(sozlesmeId, True))
+        liste.Add(CerceveSozlesmesiOlustur(sozlesmeId, True))
         Return liste
     End Function
 
