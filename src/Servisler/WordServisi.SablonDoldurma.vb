@@ -24,7 +24,7 @@ Partial Public Class WordServisi
         Dim firmaAyarRow As DataRow = VeritabaniModulu.AyarlariGetir()
         ' These defaults stay when there is no settings row or the field is blank.
         Dim firmaUnvan As String = "Örnek Yazılım"
-        Dim firmaEtkili As String = ""
+        Dim firmaYetkili As String = ""
         Dim firmaTel As String = "0500 000 00 00"
         Dim firmaMail As String = "destek@ornekyazilim.example"
 
@@ -40,7 +40,7 @@ Partial Public Class WordServisi
             End If
             ' Here only null is checked, so a blank value stays blank instead of taking a default.
             If firmaAyarRow.Table.Columns.Contains("Yetkili") AndAlso Not IsDBNull(firmaAyarRow("Yetkili")) Then
-                firmaEtkili = firmaAyarRow("Yetkili").ToString().Trim()
+                firmaYetkili = firmaAyarRow("Yetkili").ToString().Trim()
             End If
             If Not IsDBNull(firmaAyarRow("Telefon")) AndAlso Not String.IsNullOrWhiteSpace(firmaAyarRow("Telefon").ToString()) Then
                 firmaTel = firmaAyarRow("Telefon").ToString().Trim()
@@ -165,7 +165,7 @@ Partial Public Class WordServisi
         ' KİRALAYAN — Sistem sahibinin bilgileri
         sozluk.Add("$kiralayan$", kiralayanBilgi)                 ' Kiralayan firma adı
         sozluk.Add("$kiralayan_unvan$", firmaUnvan)                ' Kiralayan firma adı
-        sozluk.Add("$kiralayan_yetkili$", firmaEtkili)             ' Kiralayan yetkilisi
+        sozluk.Add("$kiralayan_yetkili$", firmaYetkili)            ' Kiralayan yetkilisi
         sozluk.Add("$kiralayan_adres$", firmaAdres)                ' Kiralayan adresi
         sozluk.Add("$kiralayan_vergi$", firmaVergiTam)             ' Kiralayan vergi (vd+vn)
         sozluk.Add("$kiralayan_vd$", firmaVD)                      ' Kiralayan vergi dairesi
@@ -348,8 +348,7 @@ Partial Public Class WordServisi
                     If Not replaced AndAlso allTexts.Count > 0 Then
                         ' This follows the same split-run fallback as SozlukleDoldur. Both titles
                         ' are replaced in the joined text, which then moves into the first Text.
-                        Dim fullText As String = paraText
-                        Dim newText As String = Regex.Replace(fullText, "AHMET KAYA", kiralayanUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
+                        Dim newText As String = Regex.Replace(paraText, "AHMET KAYA", kiralayanUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                         newText = Regex.Replace(newText, "DENIZ MATBAA", kiraciUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                         allTexts(0).Text = newText
                         For i = 1 To allTexts.Count - 1
@@ -408,8 +407,7 @@ Partial Public Class WordServisi
                     Next
 
                     If Not replaced AndAlso allTexts.Count > 0 Then
-                        Dim fullText As String = paraText
-                        Dim newText As String = Regex.Replace(fullText, "AHMET KAYA", kiralayanUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
+                        Dim newText As String = Regex.Replace(paraText, "AHMET KAYA", kiralayanUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                         newText = Regex.Replace(newText, "DENIZ MATBAA", kiraciUnvan.Replace("$", "$$"), RegexOptions.IgnoreCase)
                         allTexts(0).Text = newText
                         For i = 1 To allTexts.Count - 1
@@ -440,7 +438,7 @@ Partial Public Class WordServisi
                 If Directory.Exists(searchPath) Then
                     ' The search is not recursive, and each file that cannot be deleted is skipped
                     ' on its own.
-                    For Each bakFile In Directory.GetFiles(searchPath, "K" & "İRA SÖZLEŞMESİ.docx.bak")
+                    For Each bakFile In Directory.GetFiles(searchPath, "KİRA SÖZLEŞMESİ.docx.bak")
                         Try
                             File.Delete(bakFile)
                         Catch
@@ -458,11 +456,11 @@ Partial Public Class WordServisi
 
             ' 2. Yalnızca değiştirilmiş (eski içerikli) dosyaları güncelle
             If Directory.Exists(sablonlarKlasoru) Then
-                Dim sablonKiraPath As String = Path.Combine(sablonlarKlasoru, "K" & "İRA SÖZLEŞMESİ.docx")
+                Dim sablonKiraPath As String = Path.Combine(sablonlarKlasoru, "KİRA SÖZLEŞMESİ.docx")
                 Dim sablonCerceve As String = Path.Combine(sablonlarKlasoru, "OPERASYONEL ARAÇ KİRALAMA ÇERÇEVE SÖZLEŞMESİ.docx")
 
                 If Directory.Exists(desktopKlasoru) Then
-                    Dim masaustuKiraPath As String = Path.Combine(desktopKlasoru, "K" & "İRA SÖZLEŞMESİ.docx")
+                    Dim masaustuKiraPath As String = Path.Combine(desktopKlasoru, "KİRA SÖZLEŞMESİ.docx")
                     Dim masaustuCerceve As String = Path.Combine(desktopKlasoru, "OPERASYONEL ARAÇ KİRALAMA ÇERÇEVE SÖZLEŞMESİ.docx")
 
                     ' Kira sözleşmesi: Masaüstündeki dosya eski etiketleri içeriyorsa güncelle
