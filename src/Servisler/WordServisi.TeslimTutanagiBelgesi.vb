@@ -63,20 +63,20 @@ Partial Public Class WordServisi
             End If
 
             ' Teknik ve Operasyonel Veriler
-            Dim fKm As String = Convert.ToInt32(row("TeslimKm")).ToString("N0", dil)
-            Dim gKm As String = Convert.ToInt32(row("KmSiniri")).ToString("N0", dil)
-            Dim fY As String = If(Not IsDBNull(row("TeslimYakit")), row("TeslimYakit").ToString(), "Full / Dolu Depo")
+            Dim teslimKm As String = Convert.ToInt32(row("TeslimKm")).ToString("N0", dil)
+            Dim kmLimiti As String = Convert.ToInt32(row("KmSiniri")).ToString("N0", dil)
+            Dim teslimYakit As String = If(Not IsDBNull(row("TeslimYakit")), row("TeslimYakit").ToString(), "Full / Dolu Depo")
             ' A whitespace-only return fuel value counts as empty. This makes the fuel row show
             ' the tick boxes instead of a blank reading.
-            Dim iY As String = If(Not IsDBNull(row("IadeYakit")) AndAlso Not String.IsNullOrWhiteSpace(row("IadeYakit").ToString()), row("IadeYakit").ToString(), "")
+            Dim iadeYakit As String = If(Not IsDBNull(row("IadeYakit")) AndAlso Not String.IsNullOrWhiteSpace(row("IadeYakit").ToString()), row("IadeYakit").ToString(), "")
 
             ' BaslangicTarihi must not be null. The return date and mileage may be null, and an
             ' empty string then marks the vehicle as not yet returned.
-            Dim bTar As String = Convert.ToDateTime(row("BaslangicTarihi")).ToString("dd.MM.yyyy")
+            Dim baslangicTarihi As String = Convert.ToDateTime(row("BaslangicTarihi")).ToString("dd.MM.yyyy")
             ' The empty strings produced here are what select the dotted placeholders in the
             ' return column further down.
-            Dim iTar As String = If(IsDBNull(row("IadeTarihi")), "", Convert.ToDateTime(row("IadeTarihi")).ToString("dd.MM.yyyy"))
-            Dim iKm As String = If(IsDBNull(row("IadeKm")), "", Convert.ToInt32(row("IadeKm")).ToString("N0", dil))
+            Dim iadeTarihi As String = If(IsDBNull(row("IadeTarihi")), "", Convert.ToDateTime(row("IadeTarihi")).ToString("dd.MM.yyyy"))
+            Dim iadeKm As String = If(IsDBNull(row("IadeKm")), "", Convert.ToInt32(row("IadeKm")).ToString("N0", dil))
 
             Dim eklemeNotlari As String = If(IsDBNull(row("EkNotlar")), "", row("EkNotlar").ToString())
             Dim iadeNotu As String = If(IsDBNull(row("IadeNotu")), "", row("IadeNotu").ToString())
@@ -84,16 +84,16 @@ Partial Public Class WordServisi
             ' --- BELGE BAŞLIĞI VE BİLGİ ÇUBUĞU ---
 
             ' Firma Ismi (Mavi)
-            Dim pHeader As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "0", .After = "40"}, New Justification With {.Val = JustificationValues.Center}),
+            body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "0", .After = "40"}, New Justification With {.Val = JustificationValues.Center}),
                 New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Bold(), New Color With {.Val = "1A5276"}, New FontSize With {.Val = "28"}), New Text("DRATEZO ARAÇ KİRALAMA VE YÖNETİMİ"))))
 
             ' Tutanak Başlığı ve Check-List Birleşik Vurgu
-            Dim pTarih As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "0", .After = "120"}, New Justification With {.Val = JustificationValues.Center}),
+            body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "0", .After = "120"}, New Justification With {.Val = JustificationValues.Center}),
                 New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Bold(), New Color With {.Val = "2C3E50"}, New FontSize With {.Val = "22"}), New Text("ARAÇ TESLİM ETME VE TESLİM ALMA KONTROL PROTOKOLÜ (CHECK-LIST)"))))
 
             ' Spacing values are in twentieths of a point, so After = "80" is 4 pt. The font size
             ' is in half points, so "18" is 9 pt. A null Durum interpolates as empty text.
-            Dim pInfo As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "0", .After = "80"}, New Justification With {.Val = JustificationValues.Both}),
+            body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "0", .After = "80"}, New Justification With {.Val = JustificationValues.Both}),
                    New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Bold(), New Color With {.Val = "34495E"}, New FontSize With {.Val = "18"}), New Text($"Sözleşme No: {sozlesmeNo}               Tutanak Tarihi: {DateTime.Now:dd.MM.yyyy HH:mm}               Durum: {row("Durum")}"))))
 
             ' --- TABLO 1: TARAFLAR ---
@@ -150,37 +150,37 @@ Partial Public Class WordServisi
             t2.Append(trHeaderCombined)
 
             ' SATIR 1: TARİH BİLGİSİ
-            Dim trKmDate As New TableRow()
-            trKmDate.Append(HucreOlustur("Teslim / İade Tarihi", True, "F9F9F9", 2600, Nothing, 18, "000000"))
-            trKmDate.Append(HucreOlustur(bTar, False, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
+            Dim trTarih As New TableRow()
+            trTarih.Append(HucreOlustur("Teslim / İade Tarihi", True, "F9F9F9", 2600, Nothing, 18, "000000"))
+            trTarih.Append(HucreOlustur(baslangicTarihi, False, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
             ' When there is no return date, a blank date line is printed to be filled in by hand.
-            trKmDate.Append(HucreOlustur(If(Not String.IsNullOrEmpty(iTar), iTar, "..... / ..... / 202..."), False, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
-            t2.Append(trKmDate)
+            trTarih.Append(HucreOlustur(If(Not String.IsNullOrEmpty(iadeTarihi), iadeTarihi, "..... / ..... / 202..."), False, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
+            t2.Append(trTarih)
 
             ' SATIR 2: KİLOMETRE BİLGİSİ
             Dim trKm As New TableRow()
             trKm.Append(HucreOlustur("Kilometre Göstergesi", True, "F9F9F9", 2600, Nothing, 18, "000000"))
-            trKm.Append(HucreOlustur($"{fKm} KM", True, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
+            trKm.Append(HucreOlustur($"{teslimKm} KM", True, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
             ' When there is no return mileage, a dotted line is printed for the reading to be
             ' written in at return.
-            trKm.Append(HucreOlustur(If(Not String.IsNullOrEmpty(iKm), $"{iKm} KM", ".................. KM"), True, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
+            trKm.Append(HucreOlustur(If(Not String.IsNullOrEmpty(iadeKm), $"{iadeKm} KM", ".................. KM"), True, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
             t2.Append(trKm)
 
             ' SATIR 3: YAKIT SEVİYESİ
-            Dim [trY] As New TableRow()
-            [trY].Append(HucreOlustur("Depo Yakıt / Mazot", True, "FEF9E7", 2600, JustificationValues.Left, 18, "7D6608"))
-            [trY].Append(HucreOlustur($"⛽ {fY}", True, "FEF9E7", 3500, JustificationValues.Center, 18, "7D6608"))
+            Dim trYakit As New TableRow()
+            trYakit.Append(HucreOlustur("Depo Yakıt / Mazot", True, "FEF9E7", 2600, JustificationValues.Left, 18, "7D6608"))
+            trYakit.Append(HucreOlustur($"⛽ {teslimYakit}", True, "FEF9E7", 3500, JustificationValues.Center, 18, "7D6608"))
             ' When there is no return fuel value, five tick boxes are printed for marking the
             ' level at return.
-            [trY].Append(HucreOlustur(If(Not String.IsNullOrEmpty(iY), $"⛽ {iY}", "[  ] Dolu  [  ] 3/4  [  ] 1/2  [  ] 1/4  [  ] Boş"), True, "FEF9E7", 3500, JustificationValues.Center, 18, "7D6608"))
-            t2.Append([trY])
+            trYakit.Append(HucreOlustur(If(Not String.IsNullOrEmpty(iadeYakit), $"⛽ {iadeYakit}", "[  ] Dolu  [  ] 3/4  [  ] 1/2  [  ] 1/4  [  ] Boş"), True, "FEF9E7", 3500, JustificationValues.Center, 18, "7D6608"))
+            t2.Append(trYakit)
 
             ' SATIR 4: KM LİMİTİ AYRACI
-            Dim trMinMax As New TableRow()
-            trMinMax.Append(HucreOlustur("KM Limiti & Yakıt Kuralı", True, "F9F9F9", 2600, Nothing, 18, "000000"))
-            trMinMax.Append(HucreOlustur($"Kiralama Limiti: {gKm} KM", False, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
-            trMinMax.Append(HucreOlustur("Eksik yakıt durumunda güncel yakıt bedeli kiracıya fatura edilir.", False, "FFFFFF", 3500, JustificationValues.Center, 16, "000000"))
-            t2.Append(trMinMax)
+            Dim trKmLimiti As New TableRow()
+            trKmLimiti.Append(HucreOlustur("KM Limiti & Yakıt Kuralı", True, "F9F9F9", 2600, Nothing, 18, "000000"))
+            trKmLimiti.Append(HucreOlustur($"Kiralama Limiti: {kmLimiti} KM", False, "FFFFFF", 3500, JustificationValues.Center, 18, "000000"))
+            trKmLimiti.Append(HucreOlustur("Eksik yakıt durumunda güncel yakıt bedeli kiracıya fatura edilir.", False, "FFFFFF", 3500, JustificationValues.Center, 16, "000000"))
+            t2.Append(trKmLimiti)
 
             body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "60", .After = "0"})))
             body.AppendChild(t2)
@@ -250,7 +250,7 @@ Partial Public Class WordServisi
             body.AppendChild(t4)
 
             ' --- YASAL BİLGİLENDİRME MADDESİ ---
-            Dim pLegal As Paragraph = body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "80", .After = "80"}, New Justification With {.Val = JustificationValues.Both}),
+            body.AppendChild(New Paragraph(New ParagraphProperties(New SpacingBetweenLines With {.Before = "80", .After = "80"}, New Justification With {.Val = JustificationValues.Both}),
                   New Run(New RunProperties(New RunFonts With {.Ascii = "Segoe UI", .HighAnsi = "Segoe UI"}, New Color With {.Val = "5D6D7E"}, New FontSize With {.Val = "16"}),
                   New Text("Yukarıda plakası ve teknik özellikleri belirtilen araç, kontrol listesinde yer alan evrak, avadanlık ve donanımları tam, belirtilen kilometre ve yakıt seviyesinde ayıpsız ve eksiksiz olarak teslim edilmiş / teslim alınmıştır. Muayene (vize) takibi kiracıya aittir."))))
 
@@ -265,9 +265,9 @@ Partial Public Class WordServisi
 
             Dim trI2 As New TableRow()
             ' The vbCrLf pairs leave blank lines in the cell as room for a signature.
-            Dim imzaRam As String = "MEHMET KAYA" & vbCrLf & vbCrLf & vbCrLf & "Tarih: ..... / ..... / 202..." & vbCrLf & "İmza / Kaşe:"
+            Dim imzaTeslimEden As String = "MEHMET KAYA" & vbCrLf & vbCrLf & vbCrLf & "Tarih: ..... / ..... / 202..." & vbCrLf & "İmza / Kaşe:"
             Dim imzaMus As String = $"{firmaAdi}" & vbCrLf & $"Yetkili: {yetkili}" & vbCrLf & vbCrLf & "Tarih: ..... / ..... / 202..." & vbCrLf & "İmza / Kaşe:"
-            trI2.Append(HucreOlustur(imzaRam, False, "FFFFFF", 4800, JustificationValues.Center, 17, "000000"))
+            trI2.Append(HucreOlustur(imzaTeslimEden, False, "FFFFFF", 4800, JustificationValues.Center, 17, "000000"))
             trI2.Append(HucreOlustur(imzaMus, False, "FFFFFF", 4800, JustificationValues.Center, 17, "000000"))
             t5.Append(trI2)
             body.AppendChild(t5)
