@@ -47,13 +47,13 @@ Partial Public Class WordServisi
             If String.IsNullOrEmpty(kiraciOnayKodu) Then kiraciOnayKodu = "ONAYLANDI"
 
             ' ─── Kiracı çerçeve onay kodu ───
-            Dim kiraciKiraKodu As String = ""
+            Dim kiraciCerceveKodu As String = ""
             If dr.Table.Columns.Contains("ECerceveOnayKodu") AndAlso Not IsDBNull(dr("ECerceveOnayKodu")) Then
-                kiraciKiraKodu = dr("ECerceveOnayKodu").ToString().Trim()
+                kiraciCerceveKodu = dr("ECerceveOnayKodu").ToString().Trim()
             End If
             ' The framework contract falls back to the rental e-approval code when it has no real
             ' code of its own.
-            If String.IsNullOrEmpty(kiraciKiraKodu) OrElse kiraciKiraKodu = "ONAYLANDI" Then kiraciKiraKodu = kiraciOnayKodu
+            If String.IsNullOrEmpty(kiraciCerceveKodu) OrElse kiraciCerceveKodu = "ONAYLANDI" Then kiraciCerceveKodu = kiraciOnayKodu
 
             ' ─── Kiralayan (yetkili) onay bilgileri ───
             Dim yetkiliOnayTarih As String = ""
@@ -70,9 +70,9 @@ Partial Public Class WordServisi
             End If
             If String.IsNullOrEmpty(yetkiliOnayTelefon) Then
                 ' With no recorded landlord phone, the phone from the settings record is used.
-                Dim ayarlarDt = VeritabaniModulu.AyarlariGetir()
-                If ayarlarDt IsNot Nothing AndAlso Not IsDBNull(ayarlarDt("Telefon")) Then
-                    yetkiliOnayTelefon = ayarlarDt("Telefon").ToString().Replace(" ", "").Trim()
+                Dim ayarRow = VeritabaniModulu.AyarlariGetir()
+                If ayarRow IsNot Nothing AndAlso Not IsDBNull(ayarRow("Telefon")) Then
+                    yetkiliOnayTelefon = ayarRow("Telefon").ToString().Replace(" ", "").Trim()
                 End If
             End If
 
@@ -137,12 +137,12 @@ Partial Public Class WordServisi
 
             ' ─── Dosya yolları ───
             Dim klasor As String = KlasorYoluGetir(dr)
-            Dim pFirma As String = TemizAd(dr("FirmaAdi").ToString())
+            Dim temizFirma As String = TemizAd(dr("FirmaAdi").ToString())
             Dim firmaAdiTam As String = dr("FirmaAdi").ToString().Trim()
             ' Spaces are stripped from the plate so that the path matches the existing file names.
             Dim plaka As String = dr("Plaka").ToString().Replace(" ", "").Trim()
-            Dim kiraPath As String = Path.Combine(klasor, $"{pFirma}_{plaka}_KIRA_SOZLESMESI.docx")
-            Dim cercevePath As String = Path.Combine(klasor, $"{pFirma}_{plaka}_CERCEVE_SOZLESMESI.docx")
+            Dim kiraPath As String = Path.Combine(klasor, $"{temizFirma}_{plaka}_KIRA_SOZLESMESI.docx")
+            Dim cercevePath As String = Path.Combine(klasor, $"{temizFirma}_{plaka}_CERCEVE_SOZLESMESI.docx")
 
             ' ─── Kira sözleşmesine imza tablosu ekle ───
             If File.Exists(kiraPath) Then
@@ -242,7 +242,7 @@ Partial Public Class WordServisi
                         ' contract gets no signature table, only the text notes.
                         Dim sonKefilParagraf = body.Descendants(Of Paragraph)().FirstOrDefault(Function(p) p.InnerText.Trim() = "NOTER GÜNCEL")
                         If sonKefilParagraf IsNot Nothing Then
-                            sonKefilParagraf.InsertAfterSelf(OlusturImzaTablosu(yetkiliMasked, yetkiliOnayKod, yetkiliOnayTarih, kiraciMasked, kiraciKiraKodu, eOnaylanmaTarih))
+                            sonKefilParagraf.InsertAfterSelf(OlusturImzaTablosu(yetkiliMasked, yetkiliOnayKod, yetkiliOnayTarih, kiraciMasked, kiraciCerceveKodu, eOnaylanmaTarih))
                         End If
 
                         Dim sonParaYetkili = body.Descendants(Of Paragraph)().LastOrDefault(Function(p) p.InnerText.Contains("KİRALAYAN") AndAlso p.InnerText.Contains("NOTER GÜNCEL"))
@@ -264,7 +264,7 @@ Partial Public Class WordServisi
                             ' 2) Kiracı e-onay notu
                             Dim kParaProps As New ParagraphProperties(New SpacingBetweenLines() With {.Before = "60", .After = "100"})
                             Dim kRprFix As New RunProperties(New Bold(), New Color() With {.Val = "C00000"}, New FontSize() With {.Val = "15"})
-                            Dim kRun As New Run(kRprFix, New Text($"[KİRACI İMZA KAŞE: {kiraciMasked} | SMS Kod: {kiraciKiraKodu} | {eOnaylanmaTarih} tarihinde elektronik olarak onaylanmıştır.]"))
+                            Dim kRun As New Run(kRprFix, New Text($"[KİRACI İMZA KAŞE: {kiraciMasked} | SMS Kod: {kiraciCerceveKodu} | {eOnaylanmaTarih} tarihinde elektronik olarak onaylanmıştır.]"))
                             Dim kiraciImzaP As New Paragraph(kParaProps, kRun)
                             sonParagrafKiraci.InsertAfterSelf(kiraciImzaP)
                         End If
@@ -296,7 +296,7 @@ Partial Public Class WordServisi
                                         New Justification() With {.Val = JustificationValues.Center}),
                                     New Run(
                                         New RunProperties(New Bold(), New Color() With {.Val = "C00000"}, New FontSize() With {.Val = "13"}),
-                                        New Text($"[✓ Kiralayan E-İmza: {yetkiliMasked} | Kod: {yetkiliOnayKod}]          [✓ Kiracı E-İmza: {kiraciMasked} | Kod: {kiraciKiraKodu}]")))
+                                        New Text($"[✓ Kiralayan E-İmza: {yetkiliMasked} | Kod: {yetkiliOnayKod}]          [✓ Kiracı E-İmza: {kiraciMasked} | Kod: {kiraciCerceveKodu}]")))
 
                                 Dim noterHeader = footer.Descendants(Of Paragraph)().FirstOrDefault(Function(p) p.InnerText.Contains("["))
                                 If noterHeader IsNot Nothing Then
@@ -320,8 +320,8 @@ Partial Public Class WordServisi
             ' Archiving depends only on the PDF existing, so an earlier PDF is still archived if
             ' the Word edit failed.
             If File.Exists(kiraPdf) Then VeritabaniModulu.SozlesmeArsivKaydet(sozlesmeId, "KIRA_SOZLESMESI", IO.Path.GetFileName(kiraPdf), kiraPdf)
-            Dim cerceveP As String = Path.ChangeExtension(cercevePath, ".pdf")
-            If File.Exists(cerceveP) Then VeritabaniModulu.SozlesmeArsivKaydet(sozlesmeId, "CERCEVE_SOZLESMESI", IO.Path.GetFileName(cerceveP), cerceveP)
+            Dim cercevePdf As String = Path.ChangeExtension(cercevePath, ".pdf")
+            If File.Exists(cercevePdf) Then VeritabaniModulu.SozlesmeArsivKaydet(sozlesmeId, "CERCEVE_SOZLESMESI", IO.Path.GetFileName(cercevePdf), cercevePdf)
 
         Catch
         End Try
