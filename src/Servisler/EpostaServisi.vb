@@ -137,12 +137,12 @@ Public Class EpostaServisi
 
             ' -- Araç Teslim Tutanağı PDF'si --
             Try
-                Dim wordUAF As String = WordServisi.TeslimTutanagiOlustur(sozlesmeId, False)
-                Dim pdfUAF As String = IO.Path.ChangeExtension(wordUAF, ".pdf")
-                If IO.File.Exists(pdfUAF) Then
-                    attachmentFiles.Add(pdfUAF)
-                ElseIf IO.File.Exists(wordUAF) Then
-                    attachmentFiles.Add(wordUAF)
+                Dim wordTutanak As String = WordServisi.TeslimTutanagiOlustur(sozlesmeId, False)
+                Dim pdfTutanak As String = IO.Path.ChangeExtension(wordTutanak, ".pdf")
+                If IO.File.Exists(pdfTutanak) Then
+                    attachmentFiles.Add(pdfTutanak)
+                ElseIf IO.File.Exists(wordTutanak) Then
+                    attachmentFiles.Add(wordTutanak)
                 End If
             Catch
             End Try
