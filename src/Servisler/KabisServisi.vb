@@ -213,8 +213,8 @@ Public Class KabisServisi
             Dim vergiNo As String = If(Not IsDBNull(dr("VergiNo")), dr("VergiNo").ToString(), "")
             Dim telefon As String = If(Not IsDBNull(dr("Telefon")), dr("Telefon").ToString(), "")
             Dim adres As String = If(dr.Table.Columns.Contains("Adres") AndAlso Not IsDBNull(dr("Adres")), dr("Adres").ToString(), "")
-            Dim bTarih As DateTime = Convert.ToDateTime(dr("BaslangicTarihi"))
-            Dim bitistarihi As DateTime = Convert.ToDateTime(dr("BitisTarihi"))
+            Dim baslangicTarihi As DateTime = Convert.ToDateTime(dr("BaslangicTarihi"))
+            Dim bitisTarihi As DateTime = Convert.ToDateTime(dr("BitisTarihi"))
             Dim teslimKm As Integer = Convert.ToInt32(dr("TeslimKm"))
             Dim sozlesmeNo As String = If(Not IsDBNull(dr("SozlesmeNo")), dr("SozlesmeNo").ToString(), "")
 
@@ -289,8 +289,8 @@ Public Class KabisServisi
             soapMessage.AppendLine($"      <MusteriTelefon>{WebUtility.HtmlEncode(telefon)}</MusteriTelefon>")
             soapMessage.AppendLine($"      <MusteriAdres>{WebUtility.HtmlEncode(adres)}</MusteriAdres>")
             ' Dates go out as local time with no offset or fractional seconds.
-            soapMessage.AppendLine($"      <BaslangicTarihi>{bTarih.ToString("yyyy-MM-ddTHH:mm:ss")}</BaslangicTarihi>")
-            soapMessage.AppendLine($"      <BitisTarihi>{bitistarihi.ToString("yyyy-MM-ddTHH:mm:ss")}</BitisTarihi>")
+            soapMessage.AppendLine($"      <BaslangicTarihi>{baslangicTarihi.ToString("yyyy-MM-ddTHH:mm:ss")}</BaslangicTarihi>")
+            soapMessage.AppendLine($"      <BitisTarihi>{bitisTarihi.ToString("yyyy-MM-ddTHH:mm:ss")}</BitisTarihi>")
             soapMessage.AppendLine($"      <TeslimKm>{teslimKm.ToString()}</TeslimKm>")
             soapMessage.AppendLine($"      <SozlesmeNo>{WebUtility.HtmlEncode(sozlesmeNo)}</SozlesmeNo>")
             soapMessage.AppendLine("    </AracKiralamaBildir>")
