@@ -112,7 +112,6 @@ Public Class NetgsmServisi
             ' code, such as "30" for a wrong account, is an error code and not credit.
             Dim parts = data.Split(" "c)
             If parts.Length > 1 AndAlso IsNumeric(parts(1)) Then Return parts(1) & " Kredi"
-            If parts.Length > 0 AndAlso IsNumeric(parts(0)) AndAlso parts(0) <> "00" Then Return "Sorgu Hatası"
 
             Return "Sorgu Hatası"
         Catch ex As Exception
