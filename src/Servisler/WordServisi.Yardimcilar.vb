@@ -181,10 +181,10 @@ Partial Public Class WordServisi
             body.AppendChild(km)
 
             ' Fiyat
-            Dim literalAy As String = Convert.ToDecimal(row("PeriyotTutari")).ToString("N2", New System.Globalization.CultureInfo("tr-TR"))
-            Dim literalToplam As String = Convert.ToDecimal(row("ToplamTutar")).ToString("N2", New System.Globalization.CultureInfo("tr-TR"))
+            Dim aylikBedel As String = Convert.ToDecimal(row("PeriyotTutari")).ToString("N2", New System.Globalization.CultureInfo("tr-TR"))
+            Dim toplamBedel As String = Convert.ToDecimal(row("ToplamTutar")).ToString("N2", New System.Globalization.CultureInfo("tr-TR"))
             Dim fiyat As New Paragraph(New Run(New Text(
-                $"AYLIK KİRA BEDELİ: {literalAy} TL - TOPLAM BEDEL: {literalToplam} TL")))
+                $"AYLIK KİRA BEDELİ: {aylikBedel} TL - TOPLAM BEDEL: {toplamBedel} TL")))
             body.AppendChild(fiyat)
 
             ' The document is saved before the Using block disposes the package.
