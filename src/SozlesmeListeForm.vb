@@ -526,18 +526,18 @@ Public Class SozlesmeListeForm
 
         Try
             Dim kiraPdf As String = ""
-            Dim cerceevePdf As String = ""
+            Dim cercevePdf As String = ""
 
             ' E-Onay tamamlanmışsa arşivlenen imzalı PDF'leri ara
             If eOnayDurumu = "Onaylandi" Then
                 Dim kiraDosya As String = VeritabaniModulu.SozlesmeArsivPdfGetir(id, "KIRA_SOZLESMESI")
-                Dim cerceevedosya As String = VeritabaniModulu.SozlesmeArsivPdfGetir(id, "CERCEVE_SOZLESMESI")
+                Dim cerceveDosya As String = VeritabaniModulu.SozlesmeArsivPdfGetir(id, "CERCEVE_SOZLESMESI")
 
                 ' The archive is used only when both signed PDFs exist. If either one is missing,
                 ' both documents are rebuilt, even one that is already archived.
-                If Not String.IsNullOrEmpty(kiraDosya) AndAlso File.Exists(kiraDosya) AndAlso Not String.IsNullOrEmpty(cerceevedosya) AndAlso File.Exists(cerceevedosya) Then
+                If Not String.IsNullOrEmpty(kiraDosya) AndAlso File.Exists(kiraDosya) AndAlso Not String.IsNullOrEmpty(cerceveDosya) AndAlso File.Exists(cerceveDosya) Then
                     kiraPdf = kiraDosya
-                    cerceevePdf = cerceevedosya
+                    cercevePdf = cerceveDosya
                 Else
                     ' Arşiv bulunamadı, belgeleri yeniden oluştur
                     Try
@@ -546,26 +546,26 @@ Public Class SozlesmeListeForm
                     End Try
 
                     Dim kiraWord As String = Servisler.WordServisi.KiraSozlesmesiOlustur(id, False)
-                    Dim cerceeveWord As String = Servisler.WordServisi.CerceveSozlesmesiOlustur(id, False)
-                    Servisler.WordServisi.FooterTemizleVeOnar(cerceeveWord)
+                    Dim cerceveWord As String = Servisler.WordServisi.CerceveSozlesmesiOlustur(id, False)
+                    Servisler.WordServisi.FooterTemizleVeOnar(cerceveWord)
 
                     Dim kiraPdfFallback As String = System.IO.Path.ChangeExtension(kiraWord, ".pdf")
-                    Dim cerceevePdfFallback As String = System.IO.Path.ChangeExtension(cerceeveWord, ".pdf")
+                    Dim cercevePdfFallback As String = System.IO.Path.ChangeExtension(cerceveWord, ".pdf")
 
                     kiraPdf = If(File.Exists(kiraPdfFallback), kiraPdfFallback, kiraWord)
-                    cerceevePdf = If(File.Exists(cerceevePdfFallback), cerceevePdfFallback, cerceeveWord)
+                    cercevePdf = If(File.Exists(cercevePdfFallback), cercevePdfFallback, cerceveWord)
                 End If
             Else
                 ' Onaylanmamış sözleşme: belgeleri yeniden oluştur
                 Dim kiraWord As String = Servisler.WordServisi.KiraSozlesmesiOlustur(id, False)
-                Dim cerceeveWord As String = Servisler.WordServisi.CerceveSozlesmesiOlustur(id, False)
-                Servisler.WordServisi.FooterTemizleVeOnar(cerceeveWord)
+                Dim cerceveWord As String = Servisler.WordServisi.CerceveSozlesmesiOlustur(id, False)
+                Servisler.WordServisi.FooterTemizleVeOnar(cerceveWord)
 
-                Dim kiraPdf2 As String = System.IO.Path.ChangeExtension(kiraWord, ".pdf")
-                Dim cerceevePdf2 As String = System.IO.Path.ChangeExtension(cerceeveWord, ".pdf")
+                Dim kiraPdfYolu As String = System.IO.Path.ChangeExtension(kiraWord, ".pdf")
+                Dim cercevePdfYolu As String = System.IO.Path.ChangeExtension(cerceveWord, ".pdf")
 
-                kiraPdf = If(File.Exists(kiraPdf2), kiraPdf2, kiraWord)
-                cerceevePdf = If(File.Exists(cerceevePdf2), cerceevePdf2, cerceeveWord)
+                kiraPdf = If(File.Exists(kiraPdfYolu), kiraPdfYolu, kiraWord)
+                cercevePdf = If(File.Exists(cercevePdfYolu), cercevePdfYolu, cerceveWord)
             End If
 
             ' Kira Sözleşmesini aç
@@ -578,13 +578,13 @@ Public Class SozlesmeListeForm
 
             ' Çerçeve Sözleşmesini aç
             Try
-                Process.Start(New ProcessStartInfo(cerceevePdf) With {.UseShellExecute = True})
+                Process.Start(New ProcessStartInfo(cercevePdf) With {.UseShellExecute = True})
             Catch ex As Exception
-                MessageBox.Show($"Belge hazırlandı ancak açılamadı: {ex.Message}{vbCrLf}{vbCrLf}Belge:{vbCrLf}{cerceevePdf}", "Belge Açılamadı", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                MessageBox.Show($"Belge hazırlandı ancak açılamadı: {ex.Message}{vbCrLf}{vbCrLf}Belge:{vbCrLf}{cercevePdf}", "Belge Açılamadı", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Return
             End Try
 
-            MessageBox.Show($"Her iki sözleşme de başarıyla açıldı!{vbCrLf}{vbCrLf}Müşteri: {musteri}{vbCrLf}Plaka: {plaka}{vbCrLf}{vbCrLf}1. Kira Sözleşmesi:{vbCrLf}{kiraPdf}{vbCrLf}{vbCrLf}2. Çerçeve Sözleşmesi:{vbCrLf}{cerceevePdf}", "İki Sözleşme de Açıldı", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show($"Her iki sözleşme de başarıyla açıldı!{vbCrLf}{vbCrLf}Müşteri: {musteri}{vbCrLf}Plaka: {plaka}{vbCrLf}{vbCrLf}1. Kira Sözleşmesi:{vbCrLf}{kiraPdf}{vbCrLf}{vbCrLf}2. Çerçeve Sözleşmesi:{vbCrLf}{cercevePdf}", "İki Sözleşme de Açıldı", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             MessageBox.Show("Sözleşmeler açılırken hata oluştu: " & ex.Message, "Hata", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
@@ -834,8 +834,8 @@ Public Class SozlesmeListeForm
         ElseIf sonuc = DialogResult.No Then
             ' A second confirmation is needed because "No" in the first dialog only declines
             ' marking the contract as reported.
-            Dim onay2 = MessageBox.Show("KABİS bildirim durumunu 'Bildirilmedi' olarak sıfırlamak ister misiniz?", "Durumu Sıfırla", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
-            If onay2 = DialogResult.Yes Then
+            Dim sifirlamaOnayi = MessageBox.Show("KABİS bildirim durumunu 'Bildirilmedi' olarak sıfırlamak ister misiniz?", "Durumu Sıfırla", MessageBoxButtons.YesNo, MessageBoxIcon.Question)
+            If sifirlamaOnayi = DialogResult.Yes Then
                 VeritabaniModulu.SozlesmeKabisDurumuGuncelle(id, False, "Bildirilmedi")
                 Yenile(False)
             End If
@@ -972,41 +972,41 @@ Public Class SozlesmeListeForm
                         Catch
                         End Try
                         Dim kiraWord As String = Servisler.WordServisi.KiraSozlesmesiOlustur(id, False)
-                        Dim kiraPdf2 As String = System.IO.Path.ChangeExtension(kiraWord, ".pdf")
-                        kiraPdf = If(File.Exists(kiraPdf2), kiraPdf2, kiraWord)
+                        Dim kiraPdfYolu As String = System.IO.Path.ChangeExtension(kiraWord, ".pdf")
+                        kiraPdf = If(File.Exists(kiraPdfYolu), kiraPdfYolu, kiraWord)
                     End If
                 Else
                     Dim kiraWord As String = Servisler.WordServisi.KiraSozlesmesiOlustur(id, False)
-                    Dim kiraPdf2 As String = System.IO.Path.ChangeExtension(kiraWord, ".pdf")
-                    kiraPdf = If(File.Exists(kiraPdf2), kiraPdf2, kiraWord)
+                    Dim kiraPdfYolu As String = System.IO.Path.ChangeExtension(kiraWord, ".pdf")
+                    kiraPdf = If(File.Exists(kiraPdfYolu), kiraPdfYolu, kiraWord)
                 End If
 
                 ' 2. Çerçeve Sözleşmesi belgesini hazırla
-                Dim cerceevePdf As String = ""
+                Dim cercevePdf As String = ""
                 If eOnayDurumu = "Onaylandi" Then
-                    Dim cerceevedosya As String = VeritabaniModulu.SozlesmeArsivPdfGetir(id, "CERCEVE_SOZLESMESI")
-                    If Not String.IsNullOrEmpty(cerceevedosya) AndAlso File.Exists(cerceevedosya) Then
-                        cerceevePdf = cerceevedosya
+                    Dim cerceveDosya As String = VeritabaniModulu.SozlesmeArsivPdfGetir(id, "CERCEVE_SOZLESMESI")
+                    If Not String.IsNullOrEmpty(cerceveDosya) AndAlso File.Exists(cerceveDosya) Then
+                        cercevePdf = cerceveDosya
                     Else
                         Try
                             Servisler.WordServisi.MevcutSozlesmelereImzaEkle(id)
                         Catch
                         End Try
-                        Dim cerceeveWord As String = Servisler.WordServisi.CerceveSozlesmesiOlustur(id, False)
-                        Servisler.WordServisi.FooterTemizleVeOnar(cerceeveWord)
-                        Dim cerceevePdf2 As String = System.IO.Path.ChangeExtension(cerceeveWord, ".pdf")
-                        cerceevePdf = If(File.Exists(cerceevePdf2), cerceevePdf2, cerceeveWord)
+                        Dim cerceveWord As String = Servisler.WordServisi.CerceveSozlesmesiOlustur(id, False)
+                        Servisler.WordServisi.FooterTemizleVeOnar(cerceveWord)
+                        Dim cercevePdfYolu As String = System.IO.Path.ChangeExtension(cerceveWord, ".pdf")
+                        cercevePdf = If(File.Exists(cercevePdfYolu), cercevePdfYolu, cerceveWord)
                     End If
                 Else
-                    Dim cerceeveWord As String = Servisler.WordServisi.CerceveSozlesmesiOlustur(id, False)
-                    Servisler.WordServisi.FooterTemizleVeOnar(cerceeveWord)
-                    Dim cerceevePdf2 As String = System.IO.Path.ChangeExtension(cerceeveWord, ".pdf")
-                    cerceevePdf = If(File.Exists(cerceevePdf2), cerceevePdf2, cerceeveWord)
+                    Dim cerceveWord As String = Servisler.WordServisi.CerceveSozlesmesiOlustur(id, False)
+                    Servisler.WordServisi.FooterTemizleVeOnar(cerceveWord)
+                    Dim cercevePdfYolu As String = System.IO.Path.ChangeExtension(cerceveWord, ".pdf")
+                    cercevePdf = If(File.Exists(cercevePdfYolu), cercevePdfYolu, cerceveWord)
                 End If
 
                 ' Her iki belgeyi yazdır
                 BelgeYazdir(kiraPdf)
-                BelgeYazdir(cerceevePdf)
+                BelgeYazdir(cercevePdf)
 
                 MessageBox.Show("Sözleşmeler varsayılan yazıcıya başarıyla gönderildi.", "Yazdırma Başarılı", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Catch ex As Exception
