@@ -206,7 +206,6 @@ Public Class SozlesmeListeForm
 
             If dgv.Columns.Contains("KalanGun") Then
                 dgv.Columns("KalanGun").HeaderText = "Kalan Süre"
-                dgv.Columns("KalanGun").Width = 130
                 dgv.Columns("KalanGun").Width = 115
                 ' Sırasını BitisTarihi'nden hemen sonra yap
                 If dgv.Columns.Contains("BitisTarihi") Then
