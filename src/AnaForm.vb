@@ -16,8 +16,8 @@ Public Class AnaForm
         ' Versiyon numarasini baslige ekle
         Try
             Me.Text = "LanrinorDijital Otomasyon - v" & RalveLin.Servisler.GuncellemeServisi.MevcutVersiyon()
-            Dim iKonu As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "app.ico")
-            If System.IO.File.Exists(iKonu) Then Me.Icon = New System.Drawing.Icon(iKonu)
+            Dim icoPath As String = System.IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "app.ico")
+            If System.IO.File.Exists(icoPath) Then Me.Icon = New System.Drawing.Icon(icoPath)
         Catch : End Try
 
         ' The sender and event args are not used, so passing Nothing opens the overview as the
