@@ -189,11 +189,11 @@ Public Class AracForm
 
         If row.Cells("Yil").Value IsNot Nothing Then
             ' The value must lie within numYil's range of 1900–2100, or the assignment throws.
-            numYil.Value = CType(Convert.ToInt32(row.Cells("Yil").Value), Decimal)
+            numYil.Value = Convert.ToInt32(row.Cells("Yil").Value)
         End If
 
         If row.Cells("GelisKM").Value IsNot Nothing Then
-            numKm.Value = CType(Convert.ToInt32(row.Cells("GelisKM").Value), Decimal)
+            numKm.Value = Convert.ToInt32(row.Cells("GelisKM").Value)
         End If
 
         If row.Cells("YakitTipi").Value IsNot Nothing Then
