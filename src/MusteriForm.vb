@@ -90,8 +90,8 @@ Public Class MusteriForm
         End If
 
         Dim firmaAdi = txtFirma.Text.Trim()
-        Dim vNum = txtVergiDairesi.Text.Trim()
-        Dim vTc = txtVergiNo.Text.Trim()
+        Dim vergiDairesi = txtVergiDairesi.Text.Trim()
+        Dim vergiNo = txtVergiNo.Text.Trim()
         Dim yetkili = txtYetkili.Text.Trim()
         Dim tel = txtTelefon.Text.Trim()
         Dim email = txtEmail.Text.Trim()
@@ -101,11 +101,11 @@ Public Class MusteriForm
             ' Any id above zero updates. Zero always inserts a new record.
             If _seciliMusteriId > 0 Then
                 ' Güncelleme İşlemi
-                VeritabaniModulu.MusteriGuncelle(_seciliMusteriId, firmaAdi, vNum, vTc, yetkili, tel, email, adr)
+                VeritabaniModulu.MusteriGuncelle(_seciliMusteriId, firmaAdi, vergiDairesi, vergiNo, yetkili, tel, email, adr)
                 MessageBox.Show($"'{firmaAdi}' müşterisi başarıyla güncellendi.", "Müşteri Güncellendi", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Else
                 ' Yeni Kayıt İşlemi
-                VeritabaniModulu.MusteriKaydet(firmaAdi, vNum, vTc, yetkili, tel, email, adr)
+                VeritabaniModulu.MusteriKaydet(firmaAdi, vergiDairesi, vergiNo, yetkili, tel, email, adr)
                 MessageBox.Show($"'{firmaAdi}' müşterisi başarıyla veritabanına kaydedildi.", "Müşteri Kaydedildi", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
 
