@@ -204,7 +204,6 @@ Public Class ElektronikOnayForm
             End If
 
             _onayTarihi = Date.Now
-            Dim girilmisTelefon As String = _kodGonderilenTelefon
 
             'Eğer yetkili aşamasında bir şekilde dolamadıysa yetkili verilerini yedek olarak atıyoruz
             If Not _yetkiliOnayTarihi.HasValue Then
@@ -226,7 +225,7 @@ Public Class ElektronikOnayForm
                     cmdSoz.Parameters.Add(New OleDb.OleDbParameter("?", OleDb.OleDbType.VarWChar, 10)).Value = _olusturulanKodKira
                     cmdSoz.Parameters.Add(New OleDb.OleDbParameter("?", OleDb.OleDbType.VarWChar, 10)).Value = _olusturulanKodCerceve
                     cmdSoz.Parameters.Add(New OleDb.OleDbParameter("?", OleDb.OleDbType.Date)).Value = _onayTarihi
-                    cmdSoz.Parameters.Add(New OleDb.OleDbParameter("?", OleDb.OleDbType.VarWChar, 20)).Value = girilmisTelefon
+                    cmdSoz.Parameters.Add(New OleDb.OleDbParameter("?", OleDb.OleDbType.VarWChar, 20)).Value = _kodGonderilenTelefon
                     cmdSoz.Parameters.Add(New OleDb.OleDbParameter("?", OleDb.OleDbType.VarWChar, 10)).Value = _yetkiliOnayKodu
                     ' Value cannot fail here, because the block above fills _yetkiliOnayTarihi
                     ' when it is empty.
