@@ -127,8 +127,7 @@ Public Class IadeAlForm
             ' Prorated limit, never below 1 km. For example, a 3,000 km limit over 30 days
             ' returned after 10 days gives 3000 / 30 * 10 = 1,000 km. Math.Round on a Double
             ' rounds halves to the nearest even number.
-            Dim kistelyevtilenLimit As Integer = Math.Max(1, Convert.ToInt32(Math.Round(CDbl(_kmLimiti) / CDbl(_toplamGun) * _kullanilanGun)))
-            _gecerliLimit = kistelyevtilenLimit
+            _gecerliLimit = Math.Max(1, Convert.ToInt32(Math.Round(_kmLimiti / _toplamGun * _kullanilanGun)))
             lblKistBilgi.Text = "Kistelyevm Limiti: " & _gecerliLimit.ToString("N0") & " KM (" & _kullanilanGun & "/" & _toplamGun & " gun orani - Tam sozlesme: " & _kmLimiti.ToString("N0") & " KM)"
             lblKistBilgi.StateCommon.ShortText.Color1 = Color.FromArgb(14, 43, 82)
         Else
