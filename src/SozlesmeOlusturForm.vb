@@ -128,9 +128,9 @@ Public Class SozlesmeOlusturForm
         ' With the default 35000 per unit and 12 units, the total is 420000.
         Dim toplamBedel As Decimal = birimBedel * sure
         ' Adds 20% VAT, so 420000 becomes 504000.
-        Dim yillikKdv As Decimal = toplamBedel * 1.2D ' %20 KDV dahil
+        Dim toplamKdvli As Decimal = toplamBedel * 1.2D ' %20 KDV dahil
 
-        txtToplamTutar.Text = toplamBedel.ToString("N2") & " TL (KDV Dahil: " & yillikKdv.ToString("N2") & " TL)"
+        txtToplamTutar.Text = toplamBedel.ToString("N2") & " TL (KDV Dahil: " & toplamKdvli.ToString("N2") & " TL)"
     End Sub
 
     Private Sub btnKaydet_Click(sender As Object, e As EventArgs) Handles btnKaydet.Click
@@ -185,7 +185,6 @@ Public Class SozlesmeOlusturForm
                 Servisler.WordServisi.TeslimTutanagiOlustur(sozlesmeId, True)
             Catch ex As Exception
                 ' Sessizce gec, sorun yaratmasin (Sozlesme basariyla kaydedilmistir)
-                Dim err As String = "(Tutanak olusturulamadi: " & ex.Message & ")"
             End Try
 
             Dim klasorYolu As String = System.IO.Path.GetDirectoryName(sozlesmelerPath(0))
