@@ -76,7 +76,6 @@ Public Class GuncellemeForm
 
         Try
             ' Sürüm notlarını indir ve göster
-            Dim notText As String
             System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls Or _
                                                               System.Net.SecurityProtocolType.Tls11 Or _
                                                               System.Net.SecurityProtocolType.Tls12
@@ -84,8 +83,7 @@ Public Class GuncellemeForm
                 wcNotes.Encoding = System.Text.Encoding.UTF8
                 wcNotes.CachePolicy = New System.Net.Cache.HttpRequestCachePolicy(System.Net.Cache.HttpRequestCacheLevel.NoCacheNoStore)
                 Dim notUrl As String = ConfigurationManager.AppSettings("SurumNotlariUrl") & "?t=" & DateTime.Now.Ticks.ToString()
-                notText = Await wcNotes.DownloadStringTaskAsync(notUrl)
-                txtSurumNotlari.Text = notText
+                txtSurumNotlari.Text = Await wcNotes.DownloadStringTaskAsync(notUrl)
             End Using
         Catch ex As Exception
             txtSurumNotlari.Text = "Sürüm notlarına ulaşılamadı."
